@@ -1,0 +1,65 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents AddComputers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents AddADUsers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ilTreeView1 As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuComputers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddComputersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeleteComputers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddADUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteUsersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOperations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuADOperations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComputerLastLogonTime As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUserLastLogonTime As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuComputerOperations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPingComputers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetComputerOSAndSNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScanComputerProfilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuProfileOperations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBackup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeleteProfile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents COMPUTER As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADGROUP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents LASTADLOGON As System.Windows.Forms.ColumnHeader
+    Friend WithEvents OPERATINGSYSTEM As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SERVICEPACK As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SERIALNUMBER As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TOTALPROFILES As System.Windows.Forms.ColumnHeader
+    Friend WithEvents LASTSCAN As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ALIVE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DATEADDED As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ADDMETHOD As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+
+End Class

@@ -1,0 +1,10 @@
+Imports System.windows.Forms
+Imports ADODB
+Public Class ZALNEBEX
+Public Sub PC_Sync()
+    Dim Fname As New PCSync
+    ' ShowDialog blocks the caller until the user closes the window.
+    Fname.ShowDialog()
+End Sub
+
+End Class
