@@ -62,8 +62,8 @@ Partial Public Class ProScnFrm
         Dim tstr2 As String
         Dim tstr3 As String
         Dim tstr4 As String
-        Dim rkey As Microsoft.Win32.RegistryKey
-        Dim skey As Microsoft.Win32.RegistryKey
+        Dim rkey As RegistryKey
+        Dim skey As RegistryKey
         Dim FileCreationDateTime As DateTime
         Dim foldername As String
         Dim cnt As Integer
@@ -137,7 +137,7 @@ Partial Public Class ProScnFrm
         Try
             ' If the remote hive cannot be opened, the machine is marked "Failed to connect" and
             ' only a failure row goes to SW3.
-            rkey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, foldername)
+            rkey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, foldername)
         Catch ex As Exception
             With ListView1
                 cnt = .Items.Count()

@@ -155,8 +155,8 @@ Public Class ScanPCInfo
     End Sub
 
     Private Sub Scan_Machines(ByVal PC2Scan As String)
-        Dim regOSkey As Microsoft.Win32.RegistryKey
-        Dim regOSsurvey As Microsoft.Win32.RegistryKey
+        Dim regOSkey As RegistryKey
+        Dim regOSsurvey As RegistryKey
         Dim strKeyPath As String = ""
         Dim OSName As String = ""
         Me.sComputer = PC2Scan
@@ -183,7 +183,7 @@ Public Class ScanPCInfo
         Try
             ' Any failure here, such as an unreachable host or a denied registry connection, takes
             ' the early-exit path below. That path does not count the machine as successful.
-            regOSkey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, PC2Scan)
+            regOSkey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, PC2Scan)
         Catch EX As Exception
             ListView1.Items.Item(IndexCounter - 1).SubItems(1).Text = ""
             ListView1.Items.Item(IndexCounter - 1).SubItems(2).Text = ""

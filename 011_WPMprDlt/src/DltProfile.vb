@@ -338,10 +338,10 @@ Public Class DltProfile
         Dim bSID As Boolean = False
         Dim bVistaProfile As Boolean = False
         Me.bAccess = True
-        Dim regKey As Microsoft.Win32.RegistryKey
+        Dim regKey As RegistryKey
         Dim ProdName As String
-        Dim Xkey As Microsoft.Win32.RegistryKey
-        Dim regHiveUsers As Microsoft.Win32.RegistryKey
+        Dim Xkey As RegistryKey
+        Dim regHiveUsers As RegistryKey
         Dim ExamineSID As String
         Dim ExamineGUID As String
         Dim CT As Integer

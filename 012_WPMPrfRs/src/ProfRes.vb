@@ -682,7 +682,7 @@ Public Class ProfRes
         Try
             ' Failing to open the target's remote registry is treated as a lost connection, and
             ' the profile is aborted before any file is touched.
-            hitem = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.Users, Computer).GetSubKeyNames
+            hitem = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.Users, Computer).GetSubKeyNames
         Catch ex1
             'Report error and abort restore
             bProfileAvailable = False
@@ -710,7 +710,7 @@ Public Class ProfRes
         End If
         Dim OSName As String
         Dim KeyName As String
-        localkey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Computer)
+        localkey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Computer)
         'Check to see if the profile guid exists
         KeyName = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileGuid\" & LCase(GUIDRESTORED)
         Dim sKey As RegistryKey = localkey.OpenSubKey(KeyName)
@@ -733,7 +733,7 @@ Public Class ProfRes
         Else
             bProfileAvailable = True
         End If
-        localkey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Computer)
+        localkey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Computer)
         Dim NTMachine As RegistryKey = localkey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion")
         OSName = NTMachine.GetValue("ProductName")
         ' An empty ProductName is treated as the target being unreachable, and the restore is
@@ -1068,13 +1068,13 @@ Public Class ProfRes
         Try
             ' Re-reads the target's HKEY_USERS only to confirm the machine is still reachable. A
             ' failure here aborts the registry stage.
-            hitem = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.Users, TARGETRESTORED).GetSubKeyNames
+            hitem = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.Users, TARGETRESTORED).GetSubKeyNames
         Catch ex1 As Exception
             bRegExport = False
             bKill = True
             Exit Sub
         End Try
-        localkey2 = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, TARGETRESTORED)
+        localkey2 = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, TARGETRESTORED)
         'Check to see if the profile guid exists
         KeyName = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileGuid\" & LCase(GUIDRESTORED)
         sKey = localkey2.OpenSubKey(KeyName)
