@@ -214,10 +214,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This handler has no Handles clause and passes the click on to the delete menu item, so both
-    ''' routes run the same code.
+    ''' The toolbar button passes the click on to the delete menu item, so both routes run the same
+    ''' code.
     ''' </summary>
-    Private Sub DeleteProfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteProfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteProfiles.Click
         mnuDeleteProfile.PerformClick()
     End Sub
 

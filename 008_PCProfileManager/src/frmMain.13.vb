@@ -398,7 +398,7 @@ SkipRecord:
     ''' Runs the same backup as the menu by raising mnuBackup's Click, so both entry points share
     ''' one code path.
     ''' </summary>
-    Private Sub BackUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BackUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackUp.Click
         mnuBackup.PerformClick()
     End Sub
 

@@ -35,7 +35,7 @@ Partial Public Class frmMain
     ''' ProfRS.tmp then has content, it runs Profile_Restore and stores each line of RSData.mrg in
     ''' the results table. Finally it raises the Refresh item.
     ''' </summary>
-    Private Sub mnuRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRestore.Click
 
         Dim objPrfRs As New WPMPrfRs.WPMPrfRs
         Dim X As Integer
@@ -387,18 +387,18 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The context-menu entry reuses the restore logic by raising mnuRestore's Click.
     ''' </summary>
-    Private Sub cmsRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsRestore.Click
         mnuRestore.PerformClick()
     End Sub
 
     ''' <summary>
     ''' The toolbar button reuses the restore logic in the same way.
     ''' </summary>
-    Private Sub Restore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Restore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Restore.Click
         mnuRestore.PerformClick()
     End Sub
 
-    Private Sub mnuSyncPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSyncPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSyncPC.Click
 
         Dim ZALNEBEX As New ZALNEBEX.ZALNEBEX
         Dim bValue1 As Boolean
@@ -474,7 +474,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuSyncUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSyncUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSyncUsers.Click
 
         Dim ELVETRO As New ELVETRO.ELVETRO
         Dim bValue1 As Boolean
@@ -551,23 +551,38 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub SynchPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SynchPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SynchPC.Click
         ' The toolbar button reuses the PC sync by raising mnuSyncPC's Click.
         mnuSyncPC.PerformClick()
     End Sub
 
-    Private Sub SynchUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SynchUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SynchUsers.Click
         ' The toolbar button reuses the user sync by raising mnuSyncUsers's Click.
         mnuSyncUsers.PerformClick()
     End Sub
 
-    Private Sub AddLicenseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddLicenseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddLicenseToolStripMenuItem.Click
         Dim WPMLDLib As New WPMLDLib.WPMLDLib
-        Dim BR1 As BinaryReader
-        Dim LFV As String
 
         ' The license file is checked only after WPM_Lock_Down returns.
         WPMLDLib.WPM_Lock_Down()
+
+        Call Read_License_File()
+        ' The close prompt depends only on the flag, so it also appears when bIsLicensed was
+        ' already True and the license file is missing.
+        If bIsLicensed = True Then
+            MsgBox("The console needs to be closed and then reopened for the license to be in effect.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "License Entry")
+            Me.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the licence state from LicenseFile into the flags; the start of the program and Add
+    ''' License both read it here.
+    ''' </summary>
+    Private Sub Read_License_File()
+        Dim BR1 As BinaryReader
+        Dim LFV As String
 
         If File.Exists(LicenseFile) Then
             BFS1 = New FileStream(LicenseFile, FileMode.Open)
@@ -594,12 +609,6 @@ Partial Public Class frmMain
             End If
             BR1.Close()
             BFS1.Close()
-        End If
-        ' The close prompt depends only on the flag, so it also appears when bIsLicensed was
-        ' already True and the license file is missing.
-        If bIsLicensed = True Then
-            MsgBox("The console needs to be closed and then reopened for the license to be in effect.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "License Entry")
-            Me.Close()
         End If
     End Sub
 

@@ -171,11 +171,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This method has no Handles clause, so it runs only if attached to ListView6.ColumnClick with
-    ''' AddHandler. Otherwise it follows the same cycle, using ListViewComparer6.
+    ''' ListView6's sorter. It follows the same cycle, using ListViewComparer6.
     ''' </summary>
     Private Sub ListView6_ColumnClick(ByVal sender As Object,
-      ByVal e As ColumnClickEventArgs)
+      ByVal e As ColumnClickEventArgs) Handles ListView6.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader =
             ListView6.Columns(e.Column)
@@ -223,11 +222,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This method also lacks a Handles clause, so it must be attached with AddHandler to respond
-    ''' to ListView7 column clicks. It sorts through ListViewComparer7.
+    ''' ListView7's sorter. It sorts through ListViewComparer7.
     ''' </summary>
     Private Sub ListView7_ColumnClick(ByVal sender As Object,
-      ByVal e As ColumnClickEventArgs)
+      ByVal e As ColumnClickEventArgs) Handles ListView7.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader =
             ListView7.Columns(e.Column)
@@ -275,11 +273,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This is ListView8's sorter, again with no Handles clause. The marker logic is identical, and
-    ''' the comparer is ListViewComparer8.
+    ''' This is ListView8's sorter. The marker logic is identical, and the comparer is
+    ''' ListViewComparer8.
     ''' </summary>
     Private Sub ListView8_ColumnClick(ByVal sender As Object,
-      ByVal e As ColumnClickEventArgs)
+      ByVal e As ColumnClickEventArgs) Handles ListView8.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader =
             ListView8.Columns(e.Column)
@@ -327,11 +325,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This is ListView9's sorter, with no Handles clause. It builds ListViewComparer9 from the
-    ''' column index and the order.
+    ''' This is ListView9's sorter. It builds ListViewComparer9 from the column index and the
+    ''' order.
     ''' </summary>
     Private Sub ListView9_ColumnClick(ByVal sender As Object,
-      ByVal e As ColumnClickEventArgs)
+      ByVal e As ColumnClickEventArgs) Handles ListView9.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader =
             ListView9.Columns(e.Column)
@@ -379,11 +377,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' This is ListView10's sorter, with no Handles clause. It follows the same cycle and sorts
-    ''' through ListViewComparer10.
+    ''' This is ListView10's sorter. It follows the same cycle and sorts through
+    ''' ListViewComparer10.
     ''' </summary>
     Private Sub ListView10_ColumnClick(ByVal sender As Object,
-      ByVal e As ColumnClickEventArgs)
+      ByVal e As ColumnClickEventArgs) Handles ListView10.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader =
             ListView10.Columns(e.Column)
@@ -431,11 +429,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' These context handlers also have no Handles clauses, so they must be attached with
-    ''' AddHandler. PerformClick raises Click only while the target item is enabled and available,
-    ''' so disabling mnuRefresh also silences this entry.
+    ''' These context handlers forward to the menu items. PerformClick raises Click only while the
+    ''' target item is enabled and available, so disabling mnuRefresh also silences this entry.
     ''' </summary>
-    Private Sub cmsRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsRefresh.Click
         'REFRESH LISTVIEW CONTENTS IN COMPUTERS PANEL
         mnuRefresh.PerformClick()
     End Sub
@@ -444,7 +441,7 @@ Partial Public Class frmMain
     ''' The select-all entries of every panel call this one mnuSelectAll item, so they all run the
     ''' same action.
     ''' </summary>
-    Private Sub cmsSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsSelectAll.Click
         'SELECT ALL ITEMS IN LISTVIEW IN COMPUTERS PANEL
         mnuSelectAll.PerformClick()
     End Sub
@@ -453,7 +450,7 @@ Partial Public Class frmMain
     ''' Computer-profile refresh calls the same mnuRefresh as the computers, users and profiles
     ''' panels.
     ''' </summary>
-    Private Sub cmsViewRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsViewRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsViewRefresh.Click
         'REFRESH LISTVIEW CONTENTS IN COMPUTER PROFILES PANEL
         mnuRefresh.PerformClick()
     End Sub
@@ -462,7 +459,7 @@ Partial Public Class frmMain
     ''' This forwards to mnuSelectAll, the same item used by the computers, users and profiles
     ''' panels.
     ''' </summary>
-    Private Sub cmdViewSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdViewSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewSelectAll.Click
         'SELECT ALL ITEMS IN LISTVIEW IN COMPUTER PROFILES PANEL
         mnuSelectAll.PerformClick()
     End Sub
@@ -471,7 +468,7 @@ Partial Public Class frmMain
     ''' The add-computers dialog runs through AddComputersToolStripMenuItem's own Click handler, so
     ''' menu and context entry behave the same.
     ''' </summary>
-    Private Sub cmsAddComputers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsAddComputers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsAddComputers.Click
         'SHOW ADD COMPUTER ADLIB DIALOG
         AddComputersToolStripMenuItem.PerformClick()
     End Sub
@@ -480,7 +477,7 @@ Partial Public Class frmMain
     ''' This forwards to mnuDeleteComputers; whether it does anything depends on that item being
     ''' enabled.
     ''' </summary>
-    Private Sub cmsDeleteComputers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsDeleteComputers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsDeleteComputers.Click
         'SHOW DELETE COMPUTERS DIALOG
         mnuDeleteComputers.PerformClick()
     End Sub
@@ -489,7 +486,7 @@ Partial Public Class frmMain
     ''' This forwards to mnuComputerLastLogonTime; the user-panel counterpart calls
     ''' mnuUserLastLogonTime.
     ''' </summary>
-    Private Sub cmsPCLLT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsPCLLT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsPCLLT.Click
         'SHOW LAST LOGON TIME DIALOG FOR COMPUTERS
         mnuComputerLastLogonTime.PerformClick()
     End Sub
@@ -497,7 +494,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to mnuPingComputers.
     ''' </summary>
-    Private Sub cmsPing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsPing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsPing.Click
         'SHOW PING COMPUTERS DIALOG
         mnuPingComputers.PerformClick()
     End Sub
@@ -506,7 +503,7 @@ Partial Public Class frmMain
     ''' The target here is the PCInfo toolbar button rather than a menu item, but PerformClick
     ''' raises its Click in the same way.
     ''' </summary>
-    Private Sub cmsPCInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsPCInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsPCInfo.Click
         'SHOW PC INFO FORM
         PCInfo.PerformClick()
     End Sub
@@ -514,7 +511,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to ScanComputerProfilesToolStripMenuItem.
     ''' </summary>
-    Private Sub cmsScanProfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsScanProfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsScanProfiles.Click
         'SHOW SCAN COMPUTER PROFILES DIALOG
         ScanComputerProfilesToolStripMenuItem.PerformClick()
     End Sub
@@ -522,7 +519,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to mnuUserLastLogonTime, kept separate from the computer last-logon item.
     ''' </summary>
-    Private Sub cmsUserLLT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsUserLLT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUserLLT.Click
         'SHOW LAST LOGON TIME DIALOG FOR USERS
         mnuUserLastLogonTime.PerformClick()
     End Sub
@@ -530,7 +527,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to mnuAddADUsers.
     ''' </summary>
-    Private Sub cmsUserAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsUserAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUserAdd.Click
         'SHOW ADD ADUSERS DIALOG
         mnuAddADUsers.PerformClick()
     End Sub
@@ -538,7 +535,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to DeleteUsersToolStripMenuItem.
     ''' </summary>
-    Private Sub cmsUserDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsUserDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUserDelete.Click
         'SHOW DELETE USERS DIALOG
         DeleteUsersToolStripMenuItem.PerformClick()
     End Sub
@@ -546,7 +543,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The users panel shares mnuSelectAll with the other panels.
     ''' </summary>
-    Private Sub cmsUserSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsUserSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUserSelectAll.Click
         'SELECT ALL ITEMS IN LISTVIEW IN USERS PANEL
         mnuSelectAll.PerformClick()
     End Sub
@@ -554,7 +551,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The users panel shares mnuRefresh with the other panels.
     ''' </summary>
-    Private Sub cmsUserRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsUserRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUserRefresh.Click
         'REFRESH LISTVIEW CONTENTS IN USERS PANEL
         mnuRefresh.PerformClick()
     End Sub
@@ -562,7 +559,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This forwards to mnuDeleteProfile.
     ''' </summary>
-    Private Sub cmsDeleteProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsDeleteProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsDeleteProfile.Click
         'SHOW DELETE COMPUTER PROFILES DIALOG
         mnuDeleteProfile.PerformClick()
     End Sub
@@ -570,7 +567,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The profiles panel shares mnuSelectAll with the other panels.
     ''' </summary>
-    Private Sub cmsProfileSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsProfileSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsProfileSelectAll.Click
         'SELECT ALL ITEMS IN LISTVIEW IN PROFILES PANEL
         mnuSelectAll.PerformClick()
     End Sub
@@ -578,7 +575,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The profiles panel shares mnuRefresh with the other panels.
     ''' </summary>
-    Private Sub cmsProfileRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmsProfileRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsProfileRefresh.Click
         'REFRESH LISTVIEW CONTENTS IN PROFILES PANEL
         mnuRefresh.PerformClick()
     End Sub
@@ -587,7 +584,7 @@ Partial Public Class frmMain
     ''' This forwards to mnuBackup, so the backup dialog always opens through the main-menu item's
     ''' handler.
     ''' </summary>
-    Private Sub cmdBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBackup.Click
         'SHOW BACKUP COMPUTER PROFILES DIALOG
         mnuBackup.PerformClick()
     End Sub

@@ -17,7 +17,7 @@ Partial Public Class frmMain
    ''' VBScript that starts mstsc, waits until the window can be activated and sends the name as
    ''' keystrokes. It then runs the script with wscript, waits for it to finish and deletes it.
    ''' </summary>
-   Private Sub mnuRemoteDesktop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuRemoteDesktop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoteDesktop.Click
       Dim ListItem As ListViewItem
       Dim FileStream As FileStream = Nothing
       Dim StreamWriter As StreamWriter = Nothing
@@ -134,7 +134,7 @@ Partial Public Class frmMain
    ''' Starts the Computer Management console for the selected machine by passing /computer=\\name
    ''' as its argument.
    ''' </summary>
-   Private Sub mnuManage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuManage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuManage.Click
       Dim ProcessPath As String
       Dim RemotePath As String
       Dim MachineName As String
@@ -216,7 +216,7 @@ Partial Public Class frmMain
    ''' follows the same pattern as the remote desktop handler: write the script, run it with wscript
    ''' while waiting, then delete it.
    ''' </summary>
-   Private Sub mnuRemoteRegistry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuRemoteRegistry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoteRegistry.Click
       Dim ListItem As ListViewItem
       Dim FileStream As FileStream = Nothing
       Dim StreamWriter As StreamWriter = Nothing
@@ -331,7 +331,7 @@ Partial Public Class frmMain
    ''' Reboots every selected machine. After a Yes/No confirmation, it collects the names and starts
    ''' Shutdown.exe once per name, stepping a progress bar in the status strip.
    ''' </summary>
-   Private Sub mnuRemoteReboot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuRemoteReboot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoteReboot.Click
       Dim ListItem As ListViewItem
       Dim listname As String
       Dim KillCol As New Collection
@@ -440,7 +440,7 @@ Partial Public Class frmMain
    ''' Opens the selected backup's BackupLog.txt in Notepad, taking the folder from subitem 6 of the
    ''' single selected ListView11 row.
    ''' </summary>
-   Private Sub mnuViewLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuViewLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewLog.Click
       Dim ListItem As ListViewItem
       Dim listname As String = ""
       Dim KillString As String = ""
@@ -499,7 +499,7 @@ Partial Public Class frmMain
    ''' the .wpm data file and BackupLog.txt from the backup folder, deletes the folder, and then
    ''' deletes the matching database records through ADODB.
    ''' </summary>
-   Private Sub mnuDeleteBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuDeleteBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteBackup.Click
       Dim ListItem As ListViewItem
       Dim listname As String
       Dim KillString As String = ""
@@ -658,7 +658,7 @@ Partial Public Class frmMain
    ''' Opens a restore log in Notepad. The file name is built from the selected ListView12 row as
    ''' Domain_Computer_RestoreLog.txt inside the folder held in subitem 6.
    ''' </summary>
-   Private Sub mnuRestoreLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub mnuRestoreLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRestoreLog.Click
       Dim ListItem As ListViewItem
       Dim listname As String = ""
       Dim RSults As String = ""

@@ -26,10 +26,73 @@ Partial Public Class frmMain
     ''' rows itself rather than narrowing the query.
     ''' </summary>
     Friend strRequest1 As String
+    ''' <summary>
+    ''' The caption of the last group node chosen under AD Computer Groups.
+    ''' </summary>
+    Friend GroupNodeName As String
 
     Friend WithEvents tsPBar1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+
+    ''' <summary>
+    ''' Sets what the loaders and the jobs share: the program folder, the database and its
+    ''' queries, the domain, the system folder and the licence state. Then it shows the root page
+    ''' and, when the computer table is empty, offers to add computers first.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim EmptyDB As New EmptyDatabase
+        Dim noComputerData As Boolean = False
+
+        sWorkingDirectory = Application.StartupPath
+        DataSource = "Data Source=" & sWorkingDirectory & "\pmdb.mdb"
+        ObjConn = New ADODB.Connection
+        ObjRS = New ADODB.Recordset
+        strRequest1 = "SELECT * FROM PMDB.[MACHINES]"
+        strRequest3 = "SELECT * FROM PMDB.[USERS]"
+        strRequest4 = "SELECT * FROM PMDB.[PROFILES]"
+        strRequest5 = "SELECT * FROM PMDB.[BACKUP]"
+        strRequest6 = "SELECT * FROM PMDB.[RESTORE]"
+        DomainName = Environment.GetEnvironmentVariable("USERDOMAIN")
+        sSystemFolder = Environment.SystemDirectory
+        LicenseFile = sWorkingDirectory & "\WPMPLE.wpm"
+        LicenseKey = "7-0-0-2-6-7-1-3-8-21-24-13-21-23-21-22"
+        ExpiredFile = sWorkingDirectory & "\WPMEL.wpm"
+        Call Read_License_File()
+
+        TreeView1.Nodes(0).Expand()
+        TreeView1.SelectedNode = TreeView1.Nodes(0)
+
+        ' A database without a computer row is new: the Getting Started dialog offers to add computers.
+        Try
+            With ObjConn
+                .ConnectionTimeout = 30
+                .CommandTimeout = 30
+                .Provider = "Microsoft.Jet.OLEDB.4.0"
+                .ConnectionString = DataSource
+            End With
+            ObjConn.Open()
+            ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Database Connection Error")
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then
+                ObjConn.Close()
+            End If
+            Return
+        End Try
+        Try
+            ObjRS.MoveFirst()
+        Catch ex As Exception
+            noComputerData = True
+        End Try
+        ObjConn.Close()
+        If noComputerData = True Then
+            EmptyDB.ShowDialog()
+            If EmptyDB.DialogResult = Windows.Forms.DialogResult.OK Then
+                AddComputersToolStripMenuItem.PerformClick()
+            End If
+        End If
+    End Sub
 
     Private Sub Load_Data_LV1()
 
@@ -92,6 +155,8 @@ Partial Public Class frmMain
             Err_Check = True
         End Try
         If Err_Check = True Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Return
         End If
@@ -270,6 +335,8 @@ Partial Public Class frmMain
             Err_Check = True
         End Try
         If Err_Check = True Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Return
         End If
@@ -384,6 +451,59 @@ Partial Public Class frmMain
         ' Hides the progress bar and repaints, returning the status strip to its idle state.
         tsPBar1.Visible = False
         Update()
+    End Sub
+
+    ' Procedure to load the group nodes under AD Computer Groups
+    Private Sub Load_Group_Nodes()
+
+        Dim Err_Check As Boolean = False
+        Dim GroupRequest As String = "SELECT * FROM PMDB.[GROUPS]"
+
+        Try
+            With ObjConn
+                .ConnectionTimeout = 30
+                .CommandTimeout = 30
+                .Provider = "Microsoft.Jet.OLEDB.4.0"
+                .ConnectionString = DataSource
+            End With
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cannot open the database")
+            Return
+        End Try
+
+        ' open the connection
+        Try
+            ObjConn.Open()
+            ' now the recordset
+            ObjRS.Open(GroupRequest, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Database Connection Error")
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then
+                ObjConn.Close()
+            End If
+            Return
+        End Try
+
+        ' No group rows leave the node without children, so the next selection tries again.
+        Try
+            ObjRS.MoveFirst()
+        Catch ex As Exception
+            Err_Check = True
+        End Try
+        If Err_Check = True Then
+            ObjConn.Close()
+            Return
+        End If
+
+        ' One child node per group, with field 0 as its caption.
+        While ObjRS.EOF = False
+            TreeView1.SelectedNode.Nodes.Add(ObjRS.Fields.Item(0).Value.ToString)
+            ObjRS.MoveNext()
+        End While
+        TreeView1.SelectedNode.Expand()
+
+        'close the database connection
+        ObjConn.Close()
     End Sub
 
 End Class

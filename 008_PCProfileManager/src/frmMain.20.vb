@@ -9,7 +9,7 @@ Partial Public Class frmMain
     ''' then opens the database, deletes every record whose name and model match, and closes the
     ''' connection before moving to the next row.
     ''' </summary>
-    Private Sub mnuRestoreDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuRestoreDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRestoreDelete.Click
         'This subroutine removes selected PC Profiles from the database
         Dim Skip As Boolean
         ' Stays Nothing when no row is selected, which sends the handler to the no-selection
@@ -160,14 +160,14 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Shows the about box modally; the handler returns only after the box is closed.
     ''' </summary>
-    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         'Prepare an instance of the about box
         Dim frmAbout As New HlpAbt
         'Show the about box
         frmAbout.ShowDialog()
     End Sub
 
-    Private Sub ConteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConteToolStripMenuItem.Click
         'Load web help
         'Start Internet Explorer and Browse to the content page.
         'Declare strings for path

@@ -72,6 +72,8 @@ Partial Public Class frmMain
         End Try
 
         If (Errored) Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Exit Sub
         End If
@@ -190,6 +192,8 @@ Partial Public Class frmMain
         End Try
 
         If (Errored) Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Exit Sub
         End If

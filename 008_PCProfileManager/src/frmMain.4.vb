@@ -89,6 +89,8 @@ Partial Public Class frmMain
         End Try
 
         If blnNoRecord = True Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Exit Sub
         End If
@@ -261,6 +263,8 @@ Partial Public Class frmMain
         End Try
 
         If blnNoRecord = True Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Exit Sub
         End If

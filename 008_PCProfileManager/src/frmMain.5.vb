@@ -113,7 +113,9 @@ Partial Public Class frmMain
 
         If bNoData = True Then
             ' For an empty result the method returns here, before the closing steps, so the list
-            ' stays empty and the loading label stays visible.
+            ' stays empty; the status labels are set back first.
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Return
         End If
@@ -305,6 +307,8 @@ Partial Public Class frmMain
 
         If bNoData = True Then
             ' Close connection.
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Return
         End If

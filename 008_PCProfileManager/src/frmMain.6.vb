@@ -93,6 +93,8 @@ Friend bIsEval As Boolean
             noADUsers = True
         End Try
         If noADUsers = True Then
+            ToolStripStatusLabel1.Visible = True
+            ToolStripStatusLabel3.Visible = False
             ObjConn.Close()
             Exit Sub
         End If

@@ -282,7 +282,7 @@ Partial Public Class frmMain
 
         ' This runs only after a non-empty list has been written and closed. The menu's refresh
         ' handler then reloads the ListViews so the results are visible.
-        p3.WPMPng()
+        p3.main()
 
         'Reload the ListViews
         mnuRefresh.PerformClick()

@@ -46,6 +46,7 @@ Partial Public Class frmMain
         Menu3 = TreeView1.SelectedNode.Parent.Parent.Text
 
         ' Refresh the Computers, Profiles and Computer Searches
+        If Menu3 <> "Searches" Or Menu2 = "Computers" Then
         Select Case Menu1
             ' Cases compare the exact caption text, including case and spacing, so each label here
             ' must match the tree node text character for character.
@@ -113,9 +114,8 @@ Partial Public Class frmMain
                 Me.ToolStripStatusLabel1.Text = "Total Number of Profiles = " + ListView7.Items.Count.ToString
                 ListView7.EndUpdate()
             ' All five search captions in this Select Case reload ListView8 through Get_PC_Search.
-            ' Matching is on caption alone, so a user or profile search node with the same caption
-            ' also passes through here before the search blocks below run. The status label then
-            ' shows whichever text was written last.
+            ' Matching is on caption alone, so user and profile search nodes, which share these
+            ' captions, skip this Select Case and are refreshed by the search blocks below.
             Case "Recently Logged On < 30 Days"
                 ' Clear the context Listview
                 ListView8.BeginUpdate()
@@ -193,6 +193,7 @@ Partial Public Class frmMain
                 Me.ToolStripStatusLabel1.Text = "Total Number of " + TreeView1.SelectedNode.Text + " Computers = " + ListView2.Items.Count.ToString
                 ListView2.EndUpdate()
         End Select
+        End If
         ' Refresh Searches based on Parnt Menu
         If Menu3 = "Searches" Then
             ' User searches run only when the grandparent caption is "Searches" and the parent is
@@ -392,10 +393,11 @@ Partial Public Class frmMain
                     'Select Item
                     ListView7.Items(x).Selected = True
                 Next
-            ' Every other caption lands here first, including all search captions. So on a search
-            ' node this selects every item of ListView2 and focuses it before the search blocks
-            ' below move focus to the search list.
+            ' Every other caption lands here first, including all search captions. Only a group
+            ' node shows ListView2, so only there are its items selected; the search blocks below
+            ' select the search lists.
             Case Else
+                If TreeView1.SelectedNode.Parent.Text = "AD Computer Groups" Then
                 ' Computer Data Load
                 For x As Integer = 0 To ListView2.Items.Count - 1
                     'Focus on the item that is selected.
@@ -403,6 +405,7 @@ Partial Public Class frmMain
                     'Select Item
                     ListView2.Items(x).Selected = True
                 Next
+                End If
         End Select
 
         ' Select All Items in Searches

@@ -39,6 +39,14 @@ Partial Public Class frmMain
             End If
         End If
 
+        ' The list on the page being left gives up its selection, so that the jobs, which take the
+        ' first list holding a selection, act on the list in view.
+        For Each LeftPage As TabPage In TabControl1.TabPages
+            For Each LeftControl As Control In LeftPage.Controls
+                If TypeOf LeftControl Is ListView Then CType(LeftControl, ListView).SelectedItems.Clear()
+            Next
+        Next
+
         ' The first block is keyed on the node's own text. Each case sets almost the whole toolbar
         ' and menu state explicitly, because these controls keep whatever the previous selection
         ' left. A case that omits a control inherits that control's earlier value.
@@ -58,7 +66,6 @@ Partial Public Class frmMain
                 ToolStripStatusLabel1.Visible = False
                 ToolStripStatusLabel2.Text = ""
                 ToolStripStatusLabel2.Visible = False
-                ToolStripStatusLabel3.Text = ""
                 ToolStripStatusLabel3.Visible = False
                 ' mnuView and the tree context menu cmsTreeView are enabled only in cases that
                 ' show a list (all computers, a group, AD users, the profile lists, and every
@@ -94,7 +101,6 @@ Partial Public Class frmMain
                 ToolStripStatusLabel1.Visible = True
                 ToolStripStatusLabel2.Text = ""
                 ToolStripStatusLabel2.Visible = False
-                ToolStripStatusLabel3.Text = ""
                 ToolStripStatusLabel3.Visible = False
                 mnuView.Enabled = False
                 cmsTreeView.Enabled = False
@@ -117,10 +123,8 @@ Partial Public Class frmMain
                 mnuComputerOperations.Enabled = False
                 mnuProfileOperations.Enabled = False
 
-            ' The Computers container hides status label 1 without clearing its text. It does not
-            ' touch BackUp, Restore or separators 14 and 15, so those keep the state of the
-            ' previous selection. Its search children are handled by the fourth block, which keys
-            ' on this label as the parent.
+            ' The Computers container hides status label 1 without clearing its text. Its search
+            ' children are handled by the fourth block, which keys on this label as the parent.
             Case "Computers"                 ' frmMain
                 TabControl1.Visible = True
                 TabControl1.TabPages.Clear()
@@ -128,7 +132,6 @@ Partial Public Class frmMain
                 ToolStripStatusLabel1.Visible = False
                 ToolStripStatusLabel2.Text = ""
                 ToolStripStatusLabel2.Visible = False
-                ToolStripStatusLabel3.Text = ""
                 ToolStripStatusLabel3.Visible = False
                 mnuView.Enabled = False
                 cmsTreeView.Enabled = False
@@ -144,6 +147,10 @@ Partial Public Class frmMain
                 ToolStripSeparator9.Visible = False
                 mnuDeleteComputers.Enabled = False
                 DeleteUsersToolStripMenuItem.Enabled = False
+                BackUp.Visible = False
+                ToolStripSeparator14.Visible = False
+                Restore.Visible = False
+                ToolStripSeparator15.Visible = False
                 mnuComputerOperations.Enabled = False
                 mnuProfileOperations.Enabled = False
 
@@ -163,7 +170,6 @@ Partial Public Class frmMain
                 ToolStripStatusLabel1.Visible = True
                 ToolStripStatusLabel2.Text = ""
                 ToolStripStatusLabel2.Visible = False
-                ToolStripStatusLabel3.Text = ""
                 ToolStripStatusLabel3.Visible = False
                 mnuView.Enabled = True
                 cmsTreeView.Enabled = True
@@ -333,7 +339,6 @@ Partial Public Class frmMain
                 ToolStripStatusLabel1.Visible = True
                 ToolStripStatusLabel2.Text = ""
                 ToolStripStatusLabel2.Visible = False
-                ToolStripStatusLabel3.Text = ""
                 ToolStripStatusLabel3.Visible = False
                 ' Update repaints the invalidated parts of the form at once, so the new tab and
                 ' count appear before the remaining button changes run, rather than all at the
@@ -1108,7 +1113,6 @@ Partial Public Class frmMain
                         ' them.
                         ToolStripStatusLabel2.Text = ""
                         ToolStripStatusLabel2.Visible = False
-                        ToolStripStatusLabel3.Text = ""
                         ToolStripStatusLabel3.Visible = False
                         Me.Update()
 
