@@ -14,7 +14,7 @@ Public MustInherit Class ProgramFolder
     Protected ReadOnly Dir As String = Application.StartupPath
 
     Protected Sub New()
-        For Each name In {"pmdb.mdb", "Load.cfg", "Load.bak", "Users.cfg", "Users.bak", "Grps.cfg", "temp.tmp", "complete.flg"}
+        For Each name In {"pmdb.mdb", "Load.cfg", "Load.bak", "Users.cfg", "Users.bak", "Grps.cfg", "temp.tmp", "complete.flg", "WPMPLE.wpm"}
             File.Delete(Path.Combine(Dir, name))
         Next
     End Sub
