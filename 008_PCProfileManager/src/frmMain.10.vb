@@ -172,13 +172,13 @@ Partial Public Class frmMain
             'state and so when the Ping Not achieved will
             'achieved.Now check if ACCESS is off
             If MachineCheckForScan = "LV1" Then
-                If AccessCheck = InStr(1, ListView1.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
+                If InStr(1, ListView1.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
             End If
             If MachineCheckForScan = "LV2" Then
-                If AccessCheck = InStr(1, ListView2.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
+                If InStr(1, ListView2.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
             End If
             If MachineCheckForScan = "LV8" Then
-                If AccessCheck = InStr(1, ListView8.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
+                If InStr(1, ListView8.Items.Item(Location(I)).SubItems(7).Text, "No", CompareMethod.Text) > 0 And PingYesToAll = False Then MachinePingStatus = "NoAccess"
             End If
 
             ' Example with A, B and C selected and only B flagged: A goes straight to Scan; B
