@@ -190,7 +190,7 @@ Public Class ScanPCInfo
             ListView1.Items.Item(IndexCounter - 1).SubItems(3).Text = ""
             ListView1.Items.Item(IndexCounter - 1).SubItems(4).Text = "Failed to connect"
             Me.Update()
-            ' With sOS set to "Unknown", Update_DB leaves the OS, service pack and serial fields
+            ' With sDate set to "No-…", Update_DB leaves the OS, service pack and serial fields
             ' of the row untouched and writes only the "No-" date.
             Me.sOS = "Unknown"
             Me.sSP = "Unknown"
@@ -231,11 +231,11 @@ Public Class ScanPCInfo
         ' or "Unknown". The text is then normalised below.
         Get_Service_Pack()
 
-        ' WMI error text is kept as it is. An empty value becomes "Gold Release". Anything else is
-        ' prefixed, so a major version of 2 shows as "Service Pack 2".
+        ' WMI error text is kept as it is. An empty value or a major version of 0 becomes "Gold
+        ' Release". Anything else is prefixed, so a major version of 2 shows as "Service Pack 2".
         If sSP.Contains("WMI") Then
             sSP = sSP
-        ElseIf sSP = "" Then
+        ElseIf sSP = "" Or sSP = "0" Then
             sSP = "Gold Release"
         ElseIf sSP > "" And Not sSP.Contains("WMI") Then
             sSP = "Service Pack " & sSP
@@ -274,8 +274,8 @@ Public Class ScanPCInfo
 
         ListView1.Items.Item(IndexCounter - 1).SubItems(4).Text = "Updating Database"
         Me.Update()
-        ' The serial is written even when it is a fallback text, because sOS holds a real name on
-        ' this path.
+        ' The serial is written even when it is a fallback text, because the registry connected
+        ' on this path.
         Update_DB()
         ListView1.Items.Item(IndexCounter - 1).SubItems(4).Text = "Complete"
         Me.Update()
@@ -314,7 +314,7 @@ Public Class ScanPCInfo
         Try
             Searcher = New System.Management.ManagementObjectSearcher(scope, query)
             ' Seeds sSP with "0" through implicit conversion. If the query returns no instances,
-            ' the value stays "0" and is later shown as "Service Pack 0".
+            ' the value stays "0" and is later shown as "Gold Release".
             Me.sSP = 0
             Try
                 For Each QueryInstance In Searcher.Get()
@@ -360,7 +360,7 @@ Public Class ScanPCInfo
         Try
             ObjRS.MoveFirst()
         Catch ex As Exception
-            MsgBox("Cannot Open the Connection")
+            MsgBox("There are no Computers in the database to update.")
         End Try
 
 
@@ -376,9 +376,9 @@ Public Class ScanPCInfo
         End Try
 
 
-        ' The "Yes-" prefix is added only when an OS name was found. The failed-connection path
-        ' has already made sDate "No-…".
-        If sOS <> "Unknown" Then sDate = "Yes-" & sDate
+        ' The "Yes-" prefix is added whenever the registry connected, even with no OS name. The
+        ' failed-connection path has already made sDate "No-…".
+        If Not sDate.StartsWith("No-") Then sDate = "Yes-" & sDate
         If Counter > 0 Then
             Try
                 ObjRS.MoveFirst()
@@ -390,7 +390,7 @@ Public Class ScanPCInfo
             ' the loop exits, so duplicate names update only the first row.
             Do Until ObjRS.EOF
                 If ObjRS.Fields(0).Value = sComputer Then
-                    If sOS <> "Unknown" Then
+                    If sDate.StartsWith("Yes-") Then
                         Try
                             ObjRS.Fields(4).Value = sOS
                         Catch ex As Exception
