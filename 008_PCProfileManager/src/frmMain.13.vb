@@ -119,6 +119,12 @@ Partial Public Class frmMain
                                "Local System Profile")
                         GoTo SkipRecord
                     End If
+                    ucomputerCollBU.Add(ListView6.Items(indexNum).Text)
+                    ucomputerColl.Add(ListView6.Items(indexNum).Text)
+                    uprofileColl.Add(ListView6.Items(indexNum).SubItems.Item(2).Text)
+                    uusernameColl.Add(ListView6.Items(indexNum).SubItems.Item(3).Text)
+                    uprofileNameColl.Add(ListView6.Items(indexNum).SubItems.Item(5).Text)
+                    uPathColl.Add(indexNum)
                 End If
                 If Temp_list = "LV7" Then
                     MsgBox("You cannot backup a Roaming Profile with Profile Manager.", MsgBoxStyle.Exclamation, _
@@ -377,8 +383,11 @@ SkipRecord:
                 Next
             End If
 
-            ObjRS.Close()
-            ObjConn.Close()
+            ' An empty results file left the connection closed.
+            If CollBackUpFolder.Count > 0 Then
+                ObjRS.Close()
+                ObjConn.Close()
+            End If
         End If
 
         ' Remove the Results File

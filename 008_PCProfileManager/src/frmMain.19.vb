@@ -449,7 +449,7 @@ Partial Public Class frmMain
       Dim Index As Integer
       Dim Findex As Integer
 
-      KillString2 = "\BackupLog.txt"
+      KillString2 = "\backuplog.txt"
       KillConn = "notepad.exe"
 
       Index = 0
@@ -576,14 +576,13 @@ Partial Public Class frmMain
 
       newPath = KillString + "\" + PathName(PathName.Length - 1) + ".wpm"
 
-      KillString2 = KillString & "\Backuplog.txt"
+      KillString2 = KillString & "\backuplog.txt"
 
-      ' The files are deleted first because Directory.Delete without the recursive flag throws
-      ' when the folder still has contents. Only these two known files are removed before the
-      ' folder.
+      ' The two known files are deleted first; the folder goes with whatever else it holds, such
+      ' as the logs of restores made from this backup.
       If File.Exists(newPath) = True Then File.Delete(newPath)
       If File.Exists(KillString2) = True Then File.Delete(KillString2)
-      If Directory.Exists(KillString) = True Then Directory.Delete(KillString)
+      If Directory.Exists(KillString) = True Then Directory.Delete(KillString, True)
 
       ' open the database
       Try

@@ -1,0 +1,148 @@
+Imports System.IO
+Imports PC_Profile_Manager
+Imports Xunit
+
+''' <summary>
+''' Backup and restore as frmMain runs them, on stand-in PCs named B10... (removed after each test)
+''' with a repository folder under the temp folder. PROFILES rows are seeded as the profile scan
+''' writes them: ID, machine, central profile, type, folder, path, size, user type, user name, full
+''' name, note, last access, scan date, SID, GUID.
+''' </summary>
+Public MustInherit Class ProfileJobs
+    Inherits ProgramFolder
+
+    Protected Const Sid As String = "S-1-5-21-1004336348-1177238915-682003330-1101"
+    Protected Const Guid As String = "{6F1C0B0E-5E7A-4B1B-9D2A-1B2C3D4E5F60}"
+    Protected Const BobPath As String = "C:\DOCUMENTS AND SETTINGS\BOB"
+    Protected ReadOnly Repo As String = Path.Combine(Path.GetTempPath(), "B10Repo")
+    Private ReadOnly PCs As New List(Of String)
+
+    Protected Sub New()
+        If Directory.Exists(Repo) Then Directory.Delete(Repo, True)
+        Directory.CreateDirectory(Repo)
+    End Sub
+
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
+        For Each pc In PCs
+            Run("sh", MakePCScript(), "-d", pc)
+        Next
+        Directory.Delete(Repo, True)
+    End Sub
+
+    Private Function MakePCScript() As String
+        Dim d = New DirectoryInfo(Dir)
+        While Not File.Exists(Path.Combine(d.FullName, "stubs", "make-pc.sh"))
+            d = d.Parent
+        End While
+        Return Path.Combine(d.FullName, "stubs", "make-pc.sh")
+    End Function
+
+    Protected Shared Function Run(program As String, ParamArray args() As String) As String
+        Dim info As New ProcessStartInfo(program, String.Join(" ", args.Select(Function(a) "'" & a & "'"))) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(info)
+            Dim out = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return out
+        End Using
+    End Function
+
+    ''' <summary>Makes stand-in PC name with make-pc.sh's options; a profile of BOB uses Sid and Guid.</summary>
+    Protected Sub MakePC(name As String, ParamArray options() As String)
+        PCs.Add(name)
+        Run("sh", {MakePCScript(), name}.Concat(options).ToArray())
+    End Sub
+
+    Protected Sub AddProfile(pc As String, userType As String)
+        AddRow("PROFILES", Nothing, pc, "", "Local Profile", "BOB", BobPath, "1", userType, "BOB", "Bob", "Valid Profile", Today, Today, Sid, Guid)
+    End Sub
+
+    ''' <summary>A shown frmMain with the tree node of that text selected.</summary>
+    Protected Function OpenMain(node As String) As frmMain
+        Dim main As New frmMain
+        main.Show()
+        Application.DoEvents()
+        SelectNode(main, node)
+        Return main
+    End Function
+
+    Protected Shared Sub SelectNode(main As frmMain, text As String)
+        Dim all As Func(Of TreeNodeCollection, IEnumerable(Of TreeNode)) = Nothing
+        all = Function(nodes) nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(all(n.Nodes)))
+        main.TreeView1.SelectedNode = all(main.TreeView1.Nodes).First(Function(n) n.Text = text)
+    End Sub
+
+    ''' <summary>Runs Backup on the selected profiles into Repo; gives the wizard's status rows and whether Close showed.</summary>
+    Protected Function BackUp(main As frmMain) As Tuple(Of String(), Boolean)
+        Dim result As Tuple(Of String(), Boolean) = Nothing
+        Using New Dialogs().On(Of WPMPrfBU.ProfBU)(Sub(f)
+                                                      f.tbRepository.Text = Repo
+                                                      f.cmdStartScan.PerformClick()
+                                                      result = Tuple.Create(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToArray(), f.cmdClose.Visible)
+                                                      f.cmdClose.PerformClick()
+                                                  End Sub).OnMessage("OK")
+            main.mnuBackup.PerformClick()
+        End Using
+        Return result
+    End Function
+
+End Class
+
+Public Class BackupTests
+    Inherits ProfileJobs
+
+    <Fact>
+    Public Sub Backup_archives_the_profile_with_its_registry_exports_and_log_and_a_new_backup_replaces_its_row()
+        MakePC("B10PC1", "-p", "bob:" & Sid & ":" & Guid.ToLower())
+        AddRow("MACHINES", "B10PC1")
+        AddProfile("B10PC1", "Domain User")
+        Dim main = OpenMain("All Profiles")
+        main.ListView3.Items(0).Selected = True
+        Assert.Equal({"Backup Completed Successfully"}, BackUp(main).Item1)
+        Dim folder = Path.Combine(Repo, "BOB_B10PC1")
+        Dim out = Path.Combine(Repo, "x")
+        Run("7z", "x", "-o" & out, Path.Combine(folder, "BOB_B10PC1.wpm"))
+        Assert.True(File.Exists(Path.Combine(out, "BOB", "Desktop", "notes.txt")))
+        Assert.Contains("""SidString""=""" & Sid & """", File.ReadAllText(Path.Combine(out, "BOB", "WPMPG.rgf")))
+        Assert.Contains("[HKEY_CURRENT_USER\Software\IxroVo\Temp\ProfileList\" & Sid & "]", File.ReadAllText(Path.Combine(out, "BOB", "WPMPS.rgf")))
+        Assert.Contains("Verified File Backup-BOB\Desktop\notes.txt", File.ReadAllLines(Path.Combine(folder, "backuplog.txt")))
+        Dim first = Rows("BACKUP").Single()
+        Assert.Equal(New Object() {"B10PC1", "BOB", BobPath, Repo & "\BOB_B10PC1", "Windows XP", Sid, Guid, "Backup Completed Successfully"}, first.Skip(2).ToArray())
+        Assert.Equal(Today, CDate(first(1)))
+
+        main.ListView3.Items(0).Selected = True
+        BackUp(main)
+        Assert.NotEqual(first(0), Rows("BACKUP").Single()(0))
+    End Sub
+
+    <Fact>
+    Public Sub Backup_of_a_PC_that_is_not_there_shows_Failed_to_connect_and_Close()
+        AddRow("MACHINES", "B10GONE")
+        AddProfile("B10GONE", "Domain User")
+        Dim main = OpenMain("All Profiles")
+        main.ListView3.Items(0).Selected = True
+        Dim run = BackUp(main)
+        Assert.Equal({"Failed to connect"}, run.Item1)
+        Assert.True(run.Item2)
+        Assert.Empty(Rows("BACKUP"))
+    End Sub
+
+    <Fact>
+    Public Sub Delete_Backup_removes_the_row_and_the_folder_with_a_restore_log_in_it()
+        Dim folder = Path.Combine(Repo, "BOB_B10PC1")
+        Directory.CreateDirectory(folder)
+        For Each name In {"BOB_B10PC1.wpm", "backuplog.txt", "B10PC2_BOB_RestoreLog.txt"}
+            File.WriteAllText(Path.Combine(folder, name), "")
+        Next
+        AddRow("MACHINES", "B10PC1")
+        AddRow("BACKUP", Nothing, Today, "B10PC1", "BOB", BobPath, Repo & "\BOB_B10PC1", "Windows XP", Sid, Guid, "Backup Completed Successfully")
+        Dim main = OpenMain("Backup")
+        main.ListView11.Items(0).Selected = True
+        Using New Dialogs().OnMessage("Yes")
+            main.mnuDeleteBackup.PerformClick()
+        End Using
+        Assert.False(Directory.Exists(folder))
+        Assert.Empty(Rows("BACKUP"))
+    End Sub
+
+End Class
