@@ -146,3 +146,79 @@ Public Class BackupTests
     End Sub
 
 End Class
+
+Public Class RestoreTests
+    Inherits ProfileJobs
+
+    ''' <summary>
+    ''' Runs start, answering the Restore dialog with its first backup and the wizard with Next, then
+    ''' Close once it shows (or after a minute without it); gives the status rows and whether Close showed.
+    ''' </summary>
+    Private Function RestoreTo(start As Action) As Tuple(Of String(), Boolean)
+        Dim result As Tuple(Of String(), Boolean) = Nothing
+        Dim clock = Stopwatch.StartNew()
+        Using New Dialogs().On(Of Restore)(Sub(f)
+                                               If f.ListView1.Items.Count = 0 Then Return
+                                               f.ListView1.Items(0).Selected = True
+                                               f.cmdAdd.PerformClick()
+                                               f.cmdDone.PerformClick()
+                                           End Sub).On(Of WPMPrfRs.ProfRes)(Sub(f)
+                                                                                If f.TabControl1.SelectedTab Is f.TabPage1 Then
+                                                                                    f.cmdStartScan.PerformClick()
+                                                                                ElseIf f.cmdClose.Visible OrElse clock.Elapsed.TotalMinutes > 1 Then
+                                                                                    result = Tuple.Create(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).ToArray(), f.cmdClose.Visible)
+                                                                                    f.Close()
+                                                                                End If
+                                                                            End Sub).OnMessage("OK")
+            start()
+        End Using
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub Restore_puts_the_profile_and_its_keys_on_a_PC_replacing_the_earlier_result_and_Delete_Restore_removes_it()
+        MakePC("B10PC1", "-p", "bob:" & Sid & ":" & Guid.ToLower())
+        MakePC("B10PC2")
+        AddRow("MACHINES", "B10PC1")
+        AddRow("MACHINES", "B10PC2", Nothing, Nothing, Nothing, "Microsoft Windows XP Professional")
+        AddProfile("B10PC1", "Domain User")
+        AddRow("RESTORE", Nothing, Today, "BOB", "B10PC2", BobPath, Repo & "\BOB_B10PC1", "Windows XP", Sid, Guid, "Restore Failed-Contact with B10PC2 lost")
+        Dim main = OpenMain("All Profiles")
+        main.ListView3.Items(0).Selected = True
+        BackUp(main)
+        SelectNode(main, "All Computers")
+        main.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "B10PC2").Selected = True
+        Dim run = RestoreTo(Sub() main.mnuRestore.PerformClick())
+        Assert.Equal({"Restore Completed Successfully"}, run.Item1)
+        Assert.True(run.Item2)
+        Assert.True(File.Exists("/B10PC2/C$/DOCUMENTS AND SETTINGS/BOB/Desktop/notes.txt"))
+        Dim keys = "/B10PC2/REGISTRY/HKEY_LOCAL_MACHINE/SOFTWARE/Microsoft/Windows NT/CurrentVersion/"
+        Assert.Equal(Sid, File.ReadAllText(keys & "ProfileGuid/" & Guid & "/SidString"))
+        Assert.Equal(BobPath, File.ReadAllText(keys & "ProfileList/" & Sid & "/ProfileImagePath"))
+        Dim row = Rows("RESTORE").Single()
+        Assert.Equal(New Object() {"BOB", "B10PC2", "Restore Completed Successfully"}, {row(2), row(3), row(9)})
+        Dim log = Path.Combine(Repo, "BOB_B10PC1", "B10PC2_BOB_RestoreLog.txt")
+        Assert.Contains("Restore of Profile BOB Successful", File.ReadAllLines(log))
+
+        SelectNode(main, "Restore")
+        main.ListView12.Items(0).Selected = True
+        Using New Dialogs().OnMessage("Yes")
+            main.mnuRestoreDelete.PerformClick()
+        End Using
+        Assert.Empty(Rows("RESTORE"))
+        Assert.False(File.Exists(log))
+    End Sub
+
+    <Fact>
+    Public Sub Restore_to_a_PC_of_another_OS_is_refused_and_to_a_PC_not_there_fails_each_ending_with_Close()
+        MakePC("B10PC3", "-o", "Microsoft Windows Vista Business")
+        Directory.CreateDirectory(Path.Combine(Dir, "DBM"))
+        For Each target In {"B10PC3", "B10GONE"}
+            File.WriteAllText(Path.Combine(Dir, "ProfRS.tmp"), String.Join(";", "BOB", Repo, BobPath, "Windows XP", Sid, Guid, target) & vbCrLf)
+            Dim run = RestoreTo(Sub() Call New WPMPrfRs.WPMPrfRs().Profile_Restore())
+            Assert.Equal({If(target = "B10PC3", "Backed up OS does not match OS on Target Machine", "Restore Failed-Contact with B10GONE lost")}, run.Item1)
+            Assert.True(run.Item2)
+        Next
+    End Sub
+
+End Class

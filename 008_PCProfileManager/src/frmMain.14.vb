@@ -339,10 +339,10 @@ Partial Public Class frmMain
                         End Try
 
                         Do While ObjRS.EOF <> True
-                            ' A row whose field 2 equals the line's third element and whose field
-                            ' 3 equals its second is deleted. For example, the line a;b;c;…
-                            ' removes rows where field 2 is c and field 3 is b.
-                            If sStrF2 = ObjRS.Fields(2).Value And sStrF1 = ObjRS.Fields(3).Value Then
+                            ' A row holding the line's profile (field 2) and target (field 3) is
+                            ' deleted. For example, the line a;b;c;… removes rows where field 2 is b
+                            ' and field 3 is c.
+                            If sStrF1 = ObjRS.Fields(2).Value And sStrF2 = ObjRS.Fields(3).Value Then
                                 .Delete(ADODB.AffectEnum.adAffectCurrent)
                                 ObjRS.Update()
                             End If
@@ -372,9 +372,11 @@ Partial Public Class frmMain
                 Next
             End If
             ' Both branches leave the recordset open until here, and then the connection is
-            ' released.
-            ObjRS.Close()
-            ObjConn.Close()
+            ' released; an empty results file left it closed.
+            If ResultsCol2.Count > 0 Then
+                ObjRS.Close()
+                ObjConn.Close()
+            End If
         End If
         ' RSData.mrg is deleted after being loaded, so the next restore cannot pick it up again.
         If File.Exists(sFile2) Then

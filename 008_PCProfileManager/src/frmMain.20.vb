@@ -63,10 +63,10 @@ Partial Public Class frmMain
                     ' below, the handler exits with the row already gone from the view.
                     ListView12.Items.Item(intX).Remove()
                     'Remove the existing Log
-                    strLogPath = "\" & strTPCModel & "_" & strTPCName & "_" & "RestoreLog.txt"
-                    ' The log name joins model, name and a fixed suffix, so model X1 and name PC7
-                    ' give \X1_PC7_RestoreLog.txt. The leading backslash roots the path at the
-                    ' current drive.
+                    strLogPath = strTDateTime & "\" & strTPCModel & "_" & strTPCName & "_" & "RestoreLog.txt"
+                    ' The log sits in the repository folder (subitem 6) and joins target, profile
+                    ' and a fixed suffix, so target PC7 and profile BOB give
+                    ' <repository>\PC7_BOB_RestoreLog.txt.
                     If File.Exists(strLogPath) Then
                         'Delete the existing log
                         File.Delete(strLogPath)

@@ -35,7 +35,7 @@ Public Class ProfRes
     Friend BackupFileName As String
     Friend BackupLogFile As String
     ''' <summary>
-    ''' Per-profile log in the repository, named TARGET_PROFILE_Restorelog.txt. It is recreated at
+    ''' Per-profile log in the repository, named TARGET_PROFILE_RestoreLog.txt. It is recreated at
     ''' the start of each profile, and later stages append to it only when it exists.
     ''' </summary>
     Friend RestoreLogFile As String
@@ -95,7 +95,7 @@ Public Class ProfRes
     Friend DatabaseMergeFile As String
     ''' <summary>
     ''' Stage flags for the current profile. Restore_Operations clears them at the start of each
-    ''' pass; bVerified is not in that list and is set by Verify_Expanded_Files. The helpers set the
+    ''' pass; Verify_Expanded_Files sets bVerified. The helpers set the
     ''' flags and Restore_Operations reads them to pick the next stage and status text. Any stage
     ''' that sets bKill ends the stage loop.
     ''' </summary>
@@ -320,6 +320,8 @@ Public Class ProfRes
                 bSecuritySet = False
                 bKill = False
                 bComplete = False
+                bVerified = False
+                OSType = ""
                 ' VB Collection items are 1-based, so index i from 1 to Count addresses the same
                 ' entry in every collection.
                 PROFILENAMERESTORED = ProfileName(i)
@@ -367,9 +369,9 @@ Public Class ProfRes
                 SIDFile = "WPMPS.rgf"
                 BackupLogFile = REPOSITORYRESTORED & "\" & "Backuplog.txt"
                 ' For example, target PC2 and profile bob give
-                ' \\srv\bk\bob_PC1\PC2_bob_Restorelog.txt, so restoring the same backup to another
+                ' \\srv\bk\bob_PC1\PC2_bob_RestoreLog.txt, so restoring the same backup to another
                 ' PC writes a separate log.
-                RestoreLogFile = REPOSITORYRESTORED & "\" & TARGETRESTORED & "_" & PROFILENAMERESTORED & "_Restorelog.txt"
+                RestoreLogFile = REPOSITORYRESTORED & "\" & TARGETRESTORED & "_" & PROFILENAMERESTORED & "_RestoreLog.txt"
                 'Delete restore log if exists
                 If System.IO.File.Exists(RestoreLogFile) = True Then
                     ' The log is deleted before and after the remote check, so the header written
@@ -415,6 +417,7 @@ Public Class ProfRes
                     MsgBox("The OS Types do not match. You can only restore to a machine running the same operating system.", MsgBoxStyle.Critical, "Mismatched OS Types")
                     bProfileAvailable = False
                     bWrongOS = True
+                    bKill = True
                     RemainingProfiles = RemainingProfiles - 1
                 ElseIf bProfileExists = True And bProfileAvailable = False And bKill = True And bWrongOS = False And bAbort = False And bWrongPath = False Then
                     ListView1.Items(j - 1).SubItems.Item(2).Text = "Profile already exists, restore aborted"
@@ -431,6 +434,8 @@ Public Class ProfRes
                         ListView1.Items(j - 1).SubItems.Item(2).Text = "The restore path does not exist."
                         Me.Update()
                         Me.Cursor = Cursors.Arrow
+                    ElseIf bAbort = True Then
+                        RemainingProfiles = RemainingProfiles - 1
                     End If
                 End If
                 ' Runs the stages in order: copy result, expand, registry, links or security,
@@ -466,6 +471,7 @@ Public Class ProfRes
                             Me.Update()
                             RemainingProfiles = RemainingProfiles - 1
                             bKill = True
+                            Exit Do
                         End If
                         ' bExpanded is False when extraction failed or the archive or tools could
                         ' not be removed afterwards. The registry stage runs only when copy, tools
@@ -550,7 +556,7 @@ Public Class ProfRes
                             End If
                         ElseIf bVerified = False And bFileCopied = True And bKill = False Then
                             Me.Cursor = Cursors.Arrow
-                            ListView1.Items(j - 1).SubItems.Item(2).Text = "Restore Complete with Errors-See " & TARGETRESTORED & "_" & PROFILENAMERESTORED & "_Restorelog.txt"
+                            ListView1.Items(j - 1).SubItems.Item(2).Text = "Restore Complete with Errors-See " & TARGETRESTORED & "_" & PROFILENAMERESTORED & "_RestoreLog.txt"
                             Me.Update()
                             SuccessfulProfiles = SuccessfulProfiles + 1
                             If System.IO.File.Exists(RestoreLogFile) = True Then
@@ -615,7 +621,7 @@ Public Class ProfRes
                     End If
                     ' Fallback text for failures not explained by the flags above, such as copy,
                     ' expansion, registry or permission failures.
-                    If bVerified = False And bKill = True And bWrongPath = False And bProfileExists = False Then
+                    If bVerified = False And bKill = True And bWrongPath = False And bProfileExists = False And bWrongOS = False And bLoggedOn = False Then
                         ListView1.Items(j - 1).SubItems.Item(2).Text = "Restore Failed-Contact with " & TARGETRESTORED & " lost"
                         Me.Update()
                     ElseIf bWrongPath = False And bLoggedOn = False And bWrongOS = False And bVerified = False And bProfileExists = False Then
@@ -845,6 +851,7 @@ Public Class ProfRes
         Else
             bKill = True
             bFileCopied = False
+            RemainingProfiles = RemainingProfiles - 1
             Exit Sub
         End If
     End Sub
