@@ -23,7 +23,7 @@ sed -i "/^127\.0\.0\.1 $N\$/d" /etc/hosts
 [ "$1" = -d ] && exit 0
 echo "127.0.0.1 $N" >> /etc/hosts
 shift
-OS="Microsoft Windows XP Professional" SP="Service Pack 2" SN="SN-$N" PROFILES= FOLDERS=
+OS="Microsoft Windows XP Professional" SP="Service Pack 2" USERDIRS= SN="SN-$N" PROFILES= FOLDERS=
 while getopts o:s:n:p:l:b: opt; do
     case $opt in
         o) OS=$OPTARG ;; s) SP=$OPTARG ;; n) SN=$OPTARG ;;
@@ -36,12 +36,13 @@ while getopts o:s:n:p:l:b: opt; do
 done
 case "$OS" in
     *XP*|*2000*|*2003*) HOME_DIR="DOCUMENTS AND SETTINGS" DOCS="My Documents" EXTRA="DEFAULT USER:ALL USERS" ;;
-    *) HOME_DIR=USERS DOCS=Documents EXTRA="DEFAULT:PUBLIC" ;;
+    *) HOME_DIR=USERS DOCS=Documents EXTRA="DEFAULT:PUBLIC"
+       USERDIRS="Contacts:Downloads:Favorites:Links:Music:Pictures:Saved Games:Searches:Videos" ;;
 esac
 HKLM=$PC/REGISTRY/HKEY_LOCAL_MACHINE
 CV=$HKLM/SOFTWARE/Microsoft/Windows\ NT/CurrentVersion
 val() { mkdir -p "$1" && printf '%s' "$3" > "$1/$2"; }
-folder() { mkdir -p "$1/Desktop" "$1/$DOCS" && printf 'NTUSER' > "$1/NTUser.dat" &&
+folder() { mkdir -p "$1/Desktop" "$1/$DOCS" && (IFS=:; for d in $USERDIRS; do mkdir -p "$1/$d"; done) && printf 'NTUSER' > "$1/NTUser.dat" &&
     printf 'notes\r\n' > "$1/Desktop/notes.txt" && head -c 4096 /dev/zero > "$1/$DOCS/report.doc"; }
 
 mkdir -p "$CV/ProfileList" "$CV/ProfileGuid" "$PC/REGISTRY/HKEY_USERS/.DEFAULT" "$PC/REGISTRY/HKEY_USERS/S-1-5-18"
