@@ -77,7 +77,7 @@ Public Class UsrSync
         DataSource = "Data Source=" & DBLocation
         strRequest1 = "SELECT * FROM PMDB.[USERS]"
         strRequest2 = "SELECT * FROM PMDB.[PROFILES]"
-        ToolStripStatusLabel1.Text = "Welcome to the AD Computer Synchronization Wizard-Page 1"
+        ToolStripStatusLabel1.Text = "Welcome to the AD Users Synchronization Wizard-Page 1"
         TODAYSDATE = Today
         ' Close only appears when a run ends; before the scan, Cancel is the way out.
         cmdClose.Visible = False
@@ -725,13 +725,13 @@ Public Class UsrSync
 
             If Not bFlagDelete Then
                 ObjRS.MoveFirst()
-                ' For each removed user, only the first PROFILES row that passes the test on
-                ' columns 8 and 9 gets the reason written to column 10. The profile rows
-                ' themselves are not deleted here.
+                ' For each removed user, only the first PROFILES row whose column 8 holds the name
+                ' gets the reason written to column 10 (ADFullName lists the users added, not the
+                ' removed ones). The profile rows themselves are not deleted here.
                 For DBControl1 = 1 To DBUsers.Count
                     ObjRS.MoveFirst()
                     Do Until ObjRS.EOF 'Cycle through the recordset to find the matching record
-                        If ObjRS.Fields.Item(8).Value = DBUsers.Item(DBControl1) And ObjRS.Fields.Item(9).Value = ADFullName.Item(DBControl1) Then
+                        If ObjRS.Fields.Item(8).Value = DBUsers.Item(DBControl1) Then
                             ObjRS.Fields.Item(10).Value = "User no longer in AD-Delete Profile"
                             ObjRS.Update()
                             Exit Do

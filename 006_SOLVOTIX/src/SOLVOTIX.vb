@@ -66,9 +66,8 @@ Public Class SOLVOTIX
         ' VB string comparison treats Nothing as empty, so both Nothing and "" take the Else
         ' branch, and any non-empty text compares greater than "".
         If delDomain > "" Then
-            ' The result is typed Object, so the Delete call below is late-bound and resolved at
-            ' run time against the domain container object.
-            objDirEntry = GetObject("WinNT://" & delDomain)
+            ' The domain container is bound inside the Try below, so that a wrong domain is
+            ' sorted and logged like the other directory errors.
         Else
             MsgBox("Domain Name not specified in Command Parameter.", MsgBoxStyle.Critical, "Domain Name Missing")
             srDelLog.WriteLine(delComputer & _
@@ -81,6 +80,9 @@ Public Class SOLVOTIX
             Exit Sub
         End If
         Try
+            ' The result is typed Object, so the Delete call below is late-bound and resolved at
+            ' run time against the domain container object.
+            objDirEntry = GetObject("WinNT://" & delDomain)
             ' Deletes the child object of class Computer with this name from the domain container,
             ' and any COM error surfaces here as an exception.
             objDirEntry.Delete("Computer", delComputer)
@@ -177,7 +179,7 @@ Public Class SOLVOTIX
         ' Nothing and "" both fail this test, so the missing-domain record is written and the
         ' routine returns before any directory call.
         If delDomain > "" Then
-            objDirEntry = GetObject("WinNT://" & delDomain)
+            ' Bound inside the Try below, as in Delete_PC_From_AD.
         Else
             MsgBox("Domain Name not specified in Command Parameter.", MsgBoxStyle.Critical, "Domain Name Missing")
             srDelLog.WriteLine(delUser & ",Missing Domain in command parameter," & delBy & "," & _
@@ -187,6 +189,7 @@ Public Class SOLVOTIX
             Exit Sub
         End If
         Try
+            objDirEntry = GetObject("WinNT://" & delDomain)
             ' Removes the child of class User named delUser from the domain container.
             objDirEntry.Delete("User", delUser)
             delMade = True

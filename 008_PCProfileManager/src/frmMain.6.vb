@@ -395,11 +395,9 @@ Friend bIsEval As Boolean
         Catch excpt As Exception
             noComputerData = True
         End Try
-        If noComputerData = True Then
-            ObjConn.Close()
-            Exit Sub
-        End If
-        ObjRS.MoveFirst()
+        ' No profile rows leave nothing to delete here; the directory question is still answered
+        ' below.
+        If noComputerData = False Then ObjRS.MoveFirst()
         ' Here the outer loop runs over the rows and the inner loop over the names, so every row
         ' whose field 1 matches any collected name is deleted. This differs from the first pass,
         ' which deletes only one row per name.
@@ -428,8 +426,8 @@ Friend bIsEval As Boolean
         ObjRS.Close()
 
         ObjConn.Close()
-        ' 6 is the value of MsgBoxResult.Yes. The directory is reached only if neither database
-        ' pass left the method early.
+        ' 6 is the value of MsgBoxResult.Yes. The directory is reached unless the computer table
+        ' could not be read.
         If optval = 6 Then
             For i = 1 To PCArray.Count
                 ' Each name is sent together with DomainName, one call per collected computer.

@@ -44,8 +44,9 @@ CREATE TABLE [PROFILES] (
     GUID TEXT
 );
 
+-- Each group once: the Add Computers wizards add a group row per computer and ignore a refused one.
 CREATE TABLE [GROUPS] (
-    GROUPNAME TEXT
+    GROUPNAME TEXT UNIQUE
 );
 
 CREATE TABLE [BACKUP] (

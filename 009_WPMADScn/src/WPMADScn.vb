@@ -157,7 +157,9 @@ Public Class WPMADScn
                         End If
 
                         If FoundCNF Then
-                            sTemp = Found.Path
+                            ' Mono names the server in every result's path (ldap://server/DN), where a
+                            ' serverless bind on Windows gives LDAP://DN, the form parsed below.
+                            sTemp = "LDAP://" & Split(Found.Path, "/", 4)(3)
                             PathArray = Split(sTemp, "//", -1, CompareMethod.Binary)
                             MachineList = PathArray(1)
                             DomainArray = Split(MachineList, ",", -1, CompareMethod.Binary)
@@ -440,7 +442,9 @@ Public Class WPMADScn
                         If PrefixFreePath.Contains("$$") Then PrefixFreePath = PrefixFreePath.Replace("$$", "\ ")
                         PrefixFreePath2 = PrefixFreePath
                         If PrefixFreePath2.Contains("\ ") Then PrefixFreePath2 = PrefixFreePath2.Replace("\ ", "$$")
-                        Dim UserLineGuid = Found.GetDirectoryEntry().Guid           'Gather Users Guid
+                        ' Mono's DirectoryEntry.Guid throws NotImplementedException: the GUID is read
+                        ' from the entry's objectGUID (text in the directory stand-in).
+                        Dim UserLineGuid = New Guid(CStr(Found.GetDirectoryEntry().Properties("objectGUID").Value))           'Gather Users Guid
                         UserGuid = UserLineGuid.ToString
                         Value1 = Found.GetDirectoryEntry().Properties("SAMAccountName").Value       'Active Directory Account Name
                         FullName = Found.GetDirectoryEntry().Name                   'Full Name (First, MI, Last)
@@ -463,7 +467,7 @@ Public Class WPMADScn
                             ' Escaped commas such as "Smith\, Jo" are unescaped. Fields are
                             ' separated by ";", so a comma does not disturb the layout.
                             sLine = sLine.Replace("\,", ",")
-                            If sLine.Contains("$$") Then sLine.Replace("$$", "\ ")
+                            If sLine.Contains("$$") Then sLine = sLine.Replace("$$", "\ ")
                             Databuffer.WriteLine(sLine)                                 'Save User data in a file
                         End If
                     Next
@@ -573,15 +577,19 @@ Public Class WPMADScn
             For CounterY = 1 To ExcludeNameArray.Count
                 ' A pattern containing "*" keeps only the text before the first "*". A pattern
                 ' without "*" is used whole. Either way it acts as a prefix, because only a match
-                ' at position 1 counts.
+                ' at position 1 counts (a leading "*" aside, below).
                 Ifound = InStr(ExcludeNameArray(CounterY), "*")
 
                 If Ifound > 0 Then
 
                     ExcludeArray = Split(ExcludeNameArray(CounterY), "*", -1, CompareMethod.Binary)
 
-                    If Not (ExcludeArray(0) = "*") Then
+                    ' A pattern that starts with "*" (such as "*svc") has no prefix: the text after
+                    ' the "*" may stand anywhere in the name.
+                    If Not (ExcludeArray(0) = "") Then
                         FileName = ExcludeArray(0)
+                    Else
+                        FileName = ExcludeArray(1)
                     End If
 
                 Else
@@ -594,7 +602,7 @@ Public Class WPMADScn
                 ' (position 1), but keeps "MYSVC" (position 3).
                 MatchPosition = InStr(1, UserNameArray(CounterX), FileName, CompareMethod.Text)
 
-                If MatchPosition = 1 Then
+                If MatchPosition = 1 Or (MatchPosition > 0 And Ifound = 1) Then
                     FoundIt = True
 
                     ' The first matching pattern ends the search for this user.

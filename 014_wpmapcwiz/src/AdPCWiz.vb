@@ -51,7 +51,7 @@ Public Class AdPCWiz
         LoadFile = sWorkingDirectory & "\Load.cfg"
         LoadFileBackup = sWorkingDirectory & "\Load.bak"
         GroupFile = sWorkingDirectory & "\Grps.cfg"
-        RawFile = sWorkingDirectory & "Mach.cfg"
+        RawFile = sWorkingDirectory & "\Mach.cfg"
         TempFile = sWorkingDirectory & "\MTemp.tmp"
         FlagFile = sWorkingDirectory & "\complete.flg"
         DBLocation = sWorkingDirectory & "\pmdb.mdb"

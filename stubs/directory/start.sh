@@ -9,8 +9,11 @@ pcpm_directory_start() {
     local dir state n=0
     dir=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
     state=${PCPM_STATE:-/tmp/pcpm}/slapd
-    # The code binds to "LDAP://PCPM.TEST" as on Windows, where DNS names the domain controllers.
+    # The code binds to "LDAP://PCPM.TEST" as on Windows, where DNS names the domain controllers,
+    # and to "LDAP://DC=PCPM,DC=TEST", which Windows sends to a domain controller of the domain
+    # and Mono reads as a server named "DC=PCPM,DC=TEST": both names lead here.
     grep -qi '[[:space:]]PCPM\.TEST\([[:space:]]\|$\)' /etc/hosts || echo "127.0.0.1 PCPM.TEST" >> /etc/hosts
+    grep -qi '[[:space:]]DC=PCPM,DC=TEST\([[:space:]]\|$\)' /etc/hosts || echo "127.0.0.1 DC=PCPM,DC=TEST" >> /etc/hosts
     ldapsearch -x -H ldap://127.0.0.1:389 -b DC=PCPM,DC=TEST -s base >/dev/null 2>&1 && return 0
     mkdir -p "$state/data"
     # defaultsearchbase: "LDAP://PCPM.TEST" gives no DN, so the search comes with an empty base,
