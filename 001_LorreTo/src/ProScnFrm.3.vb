@@ -492,11 +492,12 @@ Partial Public Class ProScnFrm
             For Each selecteditem In LVSelected
                 Index = selecteditem.Index
                 REMOVEUSER.Add(lvExclusions.Items(Index).Text)
-                ' A "No" row arms Remove in database mode; a standard row clears REMOVEUSER and
-                ' disables Remove, because standard names can't be deleted.
+                ' A "No" row arms Remove, in database mode unless the name is a pending addition;
+                ' a standard row clears REMOVEUSER and disables Remove, because standard names
+                ' can't be deleted.
                 If lvExclusions.Items(Index).SubItems(1).Text = "No" Then
                     cmdRemove.Enabled = True
-                    bRemoveExisting = True
+                    bRemoveExisting = Not PresentUser.Cast(Of String).Contains(lvExclusions.Items(Index).Text)
                 Else
                     REMOVEUSER.Clear()
                     cmdRemove.Enabled = False

@@ -112,8 +112,6 @@ Partial Public Class ProScnFrm
         FS3 = New FileStream(TempFile2, FileMode.Create)
         SW3 = New IO.StreamWriter(FS3)
 
-        MachinesRemaining = MachinesRemaining - 1
-
         ' Adds the machine's row; its columns are machine name, profile folder and status, so
         ' sub-items 1 and 2 are created right after.
         ListView1.Items.Add(foldername)
@@ -364,6 +362,10 @@ Partial Public Class ProScnFrm
                 Me.Update()
             End With
             ToolStripStatusLabel1.Text = "Checking for Additional Folders"
+            MachinesRemaining = MachinesRemaining - 1
+            MachinesSuccessful = MachinesSuccessful + 1
+            lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
+            lblSuccessful.Text = "Machines Successful=" & MachinesSuccessful.ToString
             TotalProfileCount = TotalProfileCount + reg.Count
             SW2.WriteLine(foldername + "," + TotalProfileCount.ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
             SW1.Close()
@@ -485,18 +487,19 @@ Partial Public Class ProScnFrm
             End With
             End Try
 
+            ' Mono joins each listed name to the path with "/", Windows with "\".
             For x = 0 To (FolderInfo.Length - 1)
-                AllFolderNames.Add(UCase(FolderInfo(x)))
+                AllFolderNames.Add(UCase(FolderInfo(x)).Replace("/", "\"))
             Next
 
             If AllFolderNames.Count > 0 Then
-                ' This is a substring test over the whole upper-case path, unlike the exact match
+                ' This is a substring test over the upper-case folder name, unlike the exact match
                 ' on reg3. Exclusion "ABC" removes both "\\PC\C$\USERS\ABC" and
                 ' "\\PC\C$\USERS\ABC.CORP", and the same restart-on-removal pattern repeats until
                 ' a full pass removes nothing.
                 For y = 1 To PROFILEEXCLUSIONS.Count
                     For x = 1 To AllFolderNames.Count
-                        tstr = AllFolderNames(x)
+                        tstr = Mid(AllFolderNames(x), InStrRev(AllFolderNames(x), "\") + 1)
                         If tstr.Contains(PROFILEEXCLUSIONS(y)) = True Then
                             AllFolderNames.Remove(x)
                             y = 0
@@ -511,11 +514,11 @@ Partial Public Class ProScnFrm
         'These folders would be the default user and all users folders
 
         If AllFolderNames.Count > 0 Then
-            ' Also a substring test: "DEFAULT" matches "\\PC\C$\USERS\DEFAULT USER" as well as
-            ' "...\DEFAULT".
+            ' Also a substring test on the folder name: "DEFAULT" matches "\\PC\C$\USERS\DEFAULT USER"
+            ' as well as "...\DEFAULT".
             For y = 1 To alluserfolders.Count
                 For x = 1 To AllFolderNames.Count
-                    tstr = AllFolderNames(x)
+                    tstr = Mid(AllFolderNames(x), InStrRev(AllFolderNames(x), "\") + 1)
                     If tstr.Contains(alluserfolders(y)) = True Then
                         AllFolderNames.Remove(x)
                         y = 0
@@ -526,10 +529,11 @@ Partial Public Class ProScnFrm
         End If
         For x = 1 To reg.Count
 
-            ' Size values are reset for each profile so a roaming or invalid entry never shows the
-            ' previous profile's size.
+            ' Size and last-use values are reset for each profile so a roaming or invalid entry never
+            ' shows the previous profile's; 1/1/1601 stands for a date not known.
             tstr5 = "0.00"
             thousandbase = 0
+            FileCreationDateTime = #1/1/1601#
 
 
             tstr = allusers(x)
@@ -662,7 +666,6 @@ Partial Public Class ProScnFrm
                     tstr4 = "Invalid Profile-Missing File System"
                     thousandbase = 0
                     tstr5 = thousandbase.ToString("####.##")
-                    MachinesRemaining = MachinesRemaining - 1
                     lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
                     Me.Update()
                     SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + ";" + reg(x) + ";" + reg4(x))
@@ -759,7 +762,9 @@ Partial Public Class ProScnFrm
                 End If
             End If
         Next x
-        ' MachinesSuccessful is only displayed here and not changed by this method.
+        ' Every profile was written, so this machine counts as scanned.
+        MachinesRemaining = MachinesRemaining - 1
+        MachinesSuccessful = MachinesSuccessful + 1
         lblSuccessful.Text = "Machines Successful=" & MachinesSuccessful.ToString
         lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
         ToolStripStatusLabel1.Text = "Checking for Additional Folders"
@@ -767,6 +772,9 @@ Partial Public Class ProScnFrm
         ' Called after every registry profile row has been written, while SW1 to SW3 are still
         ' open.
         Scan_Bad_Folders(PC2Scan)
+        ' A folder Scan_Bad_Folders could not read ends the machine there: it has closed the
+        ' writers and updated the database already.
+        If SW1.BaseStream Is Nothing Then Exit Sub
 
         ' Counts profiles after exclusions; for example, 5 subkeys with 2 excluded add 3.
         TotalProfileCount = TotalProfileCount + reg.Count

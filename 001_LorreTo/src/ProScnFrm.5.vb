@@ -162,12 +162,12 @@ Partial Public Class ProScnFrm
                             lblStat.Text = "Scanning - " + fString
                             Update()
                             ppcFileinfo = New FileInfo(fString)
-                            filesize = ppcFileinfo.Length
                             ' Any exception here ends the scan with ProfileSize left at the sum so
                             ' far. When the message names a missing path, an unreachable network
                             ' path or an invalid connection, ProfileSize is zeroed and
                             ' bLostConnection is set instead.
                             Try
+                                filesize = ppcFileinfo.Length
                                 ProfileSize = ProfileSize + filesize
                             Catch ex As Exception
                                 If UCase(ex.Message).Contains(UCase("find a part of the path")) Then

@@ -199,7 +199,7 @@ Partial Public Class ProScnFrm
                 ' anything, and only B is left to report.
                 For X = 1 To FoldersRun.Count
                     For Y = 1 To AllFolderNames.Count
-                        If AllFolderNames.Item(Y) = FoldersRun.Item(X) Then
+                        If AllFolderNames.Item(Y) = UCase(FoldersRun.Item(X)) Then
                             AllFolderNames.Remove(Y)
                             X = 0
                             Exit For
