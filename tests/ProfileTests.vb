@@ -128,4 +128,81 @@ Public Class ProfileTests
         Assert.False(standardRemovable)
     End Sub
 
+    Private Sub AddProfile(pc As String, user As String, sid As String, guid As String)
+        AddRow("PROFILES", Nothing, pc, "No", "Local Profile", user, Home & user, "0.00", "Domain User", user, "Unknown", "", #1/5/2026#, #1/5/2026#, sid, guid)
+    End Sub
+
+    ''' <summary>Whether PC's ProfileList\sid and ProfileGuid\guid keys and its folder for user are there.</summary>
+    Private Function OnPC(pc As String, user As String, sid As String, guid As String) As Boolean()
+        Dim keys = "/" & pc & "/REGISTRY/HKEY_LOCAL_MACHINE/SOFTWARE/Microsoft/Windows NT/CurrentVersion/"
+        Return {Directory.Exists(keys & "ProfileList/" & sid), Directory.Exists(keys & "ProfileGuid/" & guid), Directory.Exists("/" & pc & "/C$/DOCUMENTS AND SETTINGS/" & user)}
+    End Function
+
+    Private Function Statuses(list As ListView) As String()
+        Return list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(2).Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Delete_Profile_removes_a_profile_but_not_a_logged_on_one_or_one_on_a_missing_PC()
+        Const CarolSid = "S-1-5-21-1-2-3-1002", CarolGuid = "{C0C0C0C0-1111-2222-3333-444455556666}"
+        MakePC("S8PC1", "-p", "bob:" & BobSid & ":{" & BobGuid & "}", "-l", "carol:" & CarolSid & ":" & CarolGuid)
+        AddRow("MACHINES", "S8PC1", Nothing, Nothing, #1/5/2026#, Nothing, Nothing, Nothing, 2, #1/5/2026#, 1, Nothing, "Yes-1/5/2026")
+        AddProfile("S8PC1", "BOB", BobSid, "{" & BobGuid & "}")
+        AddProfile("S8PC1", "CAROL", CarolSid, CarolGuid)
+        AddProfile("S8GONE", "DAVE", "S-1-5-21-1-2-3-1003", "{D0D0D0D0-1111-2222-3333-444455556666}")
+        Dim shown As String() = Nothing
+        Using New Dialogs().On(Of WPMprDlt.DltProfile)(
+            Sub(f)
+                If f.cmdClose.Visible Then
+                    shown = Statuses(f.ListView1)
+                    f.cmdClose.PerformClick()
+                ElseIf f.cmdStartScan.Visible Then
+                    f.cmdStartScan.PerformClick()
+                End If
+            End Sub).OnMessage("OK")
+            MainWindow({3, 0}, Function(m) m.ListView3, "S8PC1 BOB", "S8PC1 CAROL", "S8GONE DAVE").mnuDeleteProfile.PerformClick()
+        End Using
+        Assert.Equal({"S8PC1 BOB Profile Successfully Deleted", "S8PC1 CAROL User logged on-Aborted", "S8GONE DAVE Failed to connect"}, shown)
+        Assert.Equal({False, False, False}, OnPC("S8PC1", "BOB", BobSid, "{" & BobGuid & "}"))
+        Assert.Equal({True, True, True}, OnPC("S8PC1", "CAROL", CarolSid, CarolGuid))
+        Assert.Equal({"CAROL", "DAVE"}, Rows("PROFILES").Select(Function(r) r(4).ToString()))
+        Assert.Equal({"S8PC1 1 " & Dated & " Yes-" & Dated}, Machines())
+        Assert.False(File.Exists(Path.Combine(Dir, "DelProf.tmp")))
+    End Sub
+
+    <Fact>
+    Public Sub Delete_Users_with_profiles_ticked_removes_the_users_profiles_on_each_PC()
+        MakePC("S8PC1", "-p", "bob:" & BobSid & ":{" & BobGuid & "}", "-p", "erin:S-1-5-21-1-2-3-1004:{E0E0E0E0-1111-2222-3333-444455556666}")
+        MakePC("S8PC2", "-p", "bob:" & BobSid & ":{" & BobGuid & "}")
+        AddRow("USERS", "BOB", "Bob Smith", BobGuid, #1/5/2026#)
+        AddRow("MACHINES", "S8PC1", Nothing, Nothing, #1/5/2026#, Nothing, Nothing, Nothing, 2, #1/5/2026#, 1, Nothing, "Yes-1/5/2026")
+        AddRow("MACHINES", "S8PC2", Nothing, Nothing, #1/5/2026#, Nothing, Nothing, Nothing, 1, #1/5/2026#, 1, Nothing, "Yes-1/5/2026")
+        AddProfile("S8PC1", "BOB", BobSid, "{" & BobGuid & "}")
+        AddProfile("S8PC1", "ERIN", "S-1-5-21-1-2-3-1004", "{E0E0E0E0-1111-2222-3333-444455556666}")
+        AddProfile("S8PC2", "BOB", BobSid, "{" & BobGuid & "}")
+        Dim shown As String() = Nothing
+        ' The delete thread sets the form's controls itself: the form's own thread waits for it.
+        Using New Dialogs().On(Of PC_Profile_Manager.DeleteUserDialog)(
+            Sub(f)
+                f.cbDeleteProfiles.Checked = True
+                f.OK_Button.PerformClick()
+            End Sub).On(Of WPMprDlt.DltAll)(
+            Sub(f)
+                If f.oThread.IsAlive Then f.oThread.Join()
+                If f.cmdClose.Visible Then
+                    shown = Statuses(f.ListView1)
+                    f.cmdClose.PerformClick()
+                End If
+            End Sub).OnMessage("OK")
+            MainWindow({2, 0}, Function(m) m.ListView4, "BOB").DeleteUsersToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal({"S8PC1 BOB Profile Successfully Deleted", "S8PC2 BOB Profile Successfully Deleted"}, shown)
+        For Each pc In {"S8PC1", "S8PC2"}
+            Assert.Equal({False, False, False}, OnPC(pc, "BOB", BobSid, "{" & BobGuid & "}"))
+        Next
+        Assert.Equal({"ERIN"}, Rows("PROFILES").Select(Function(r) r(4).ToString()))
+        Assert.Equal({"S8PC1 1 " & Dated & " Yes-" & Dated, "S8PC2 0 " & Dated & " Yes-" & Dated}, Machines())
+        Assert.Empty(Rows("USERS"))
+    End Sub
+
 End Class

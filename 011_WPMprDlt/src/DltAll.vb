@@ -213,12 +213,13 @@ Public Class DltAll
             lblSelected.Text = "Profiles Selected=" & MachineCount.ToString()
             lblRemaining.Text = "Profiles Remaining=" & MachinesRemaining.ToString()
             lblSuccessful.Text = "Profiles Deleted=" & MachinesSuccessful.ToString()
-            ' Cleared per profile so a locked file on one machine does not affect the next
-            ' profile's database update.
+            ' Cleared per profile so a locked file or a lost connection on one machine does not
+            ' affect the next profile.
             bOpenFile = False
+            bLostConnection = False
             Delete_Profiles(MACHINE(X), PATH(X), USERNAME(X), SID(X), GUID(X))
-            ' bAccess is False only when the registry connection failed or the user was logged on,
-            ' so those profiles skip verification and database changes.
+            ' bAccess is False only when the registry connection failed, the user was logged on or
+            ' the manifest failed, so those profiles skip verification and database changes.
             If bAccess = True Then
                 ListView1.Items(ItemCount - 1).SubItems(2).Text = "Verifying Deletion"
                 Rescan_Profile(MACHINE(X), SID(X), PATH(X), GUID(X))
@@ -280,8 +281,8 @@ Public Class DltAll
              ProfName As String, bSIDS As Boolean = False, bGUID As Boolean = False, _
              bVista As Boolean = False, Deleted As Integer, URegKeys As Array = Nothing, _
              PmjrVer As String, MjrVer As Integer = 0, Logged As Integer = 0
-        ' Starts True; set False only by the connection failure and logged-on exits, which makes
-        ' Start_Operations skip Rescan_Profile.
+        ' Starts True; set False only by the connection failure, logged-on and manifest-failed
+        ' exits, which makes Start_Operations skip Rescan_Profile.
         bAccess = True
         MachineName = PC
         ProfilePath = ProfPath
@@ -459,11 +460,12 @@ Public Class DltAll
                     End If
                 Else
                     ' Reached when the manifest step did not complete or the connection dropped;
-                    ' the profile is counted off and rmdir is not run.
+                    ' the profile is counted off, not as deleted, rmdir is not run and its rows
+                    ' stay in the database.
                     ListView1.Items(ItemCount - 1).SubItems(2).Text = "Manifest Failed"
                     Me.Update()
                     MachinesRemaining = MachinesRemaining - 1
-                    MachinesSuccessful = MachinesSuccessful + 1
+                    bAccess = False
                     lblRemaining.Text = "Profiles Remaining=" & MachinesRemaining.ToString()
                     lblSuccessful.Text = "Profiles Deleted=" & MachinesSuccessful.ToString()
                     Exit Sub
@@ -742,6 +744,7 @@ Public Class DltAll
         End If
         ' bRegValues is overwritten by this second check, so its final value reflects the GUID key
         ' lookup.
+        strProfGuid = ""
         Try
             rInst2 = rInst.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileGuid\" & GUIDDeleted2)
             strProfGuid = rInst2.GetValue("SIDString")
@@ -757,7 +760,8 @@ Public Class DltAll
             bRegValues = True
             ListView1.Items(ItemCount - 1).SubItems(2).Text = "Registry GUID Key Present"
         End If
-        If Directory.Exists(PathDeleted) = True Then
+        ' The folder is looked for on the PC's admin share, as Delete_Profiles removed it there.
+        If Directory.Exists("\\" & MachineName & "\" & Replace(PathDeleted, ":", "$")) = True Then
             bFileSystem = True
             ListView1.Items(ItemCount - 1).SubItems(2).Text = "Some Files/Folders Remain" & Chr(34)
         Else

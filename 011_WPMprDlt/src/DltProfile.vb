@@ -81,8 +81,9 @@ Public Class DltProfile
     Friend ItemCount As Integer
     Friend ProfileCount As Integer
     ''' <summary>
-    ''' Delete_Profiles clears it when the registry cannot be reached, the user is logged on, or the
-    ''' connection attempt fails. Launch_Process runs Rescan_Profile only while it is still True.
+    ''' Delete_Profiles clears it when the registry cannot be reached, the user is logged on, the
+    ''' connection attempt fails or the manifest fails. Launch_Process runs Rescan_Profile only
+    ''' while it is still True.
     ''' </summary>
     Friend bAccess As Boolean
     Friend bVistaLoaded As Boolean
@@ -261,9 +262,10 @@ Public Class DltProfile
                 Me.lblRemaining.Text = "Profiles Remaining=" & Me.MachinesRemaining.ToString
                 Me.lblSuccessful.Text = "Profiles Deleted=" & Me.MachinesSuccessful.ToString
                 Me.Update()
-                ' Cleared for every profile, so a locked file left over from the previous profile
-                ' does not mark this one as having remaining folders.
+                ' Cleared for every profile, so a locked file or a lost connection left over from
+                ' the previous profile does not mark this one.
                 Me.bOpenFile = False
+                Me.bLostConnection = False
                 Call Delete_Profiles(Me.MACHINE.Item(i), Me.PATH.Item(i), Me.USERNAME.Item(i), Me.SID.Item(i), Me.GUID.Item(i))
                 ' bAccess is still True only when Delete_Profiles connected and did not abort, so
                 ' verification and database updates happen only for profiles that were actually
@@ -534,7 +536,9 @@ Public Class DltProfile
                     Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Manifest Failed"
                     Me.Update()
                     Me.MachinesRemaining = Me.MachinesRemaining - 1
-                    Me.MachinesSuccessful = Me.MachinesSuccessful + 1
+                    ' No files were removed: the profile is not counted as deleted and its rows
+                    ' stay in the database.
+                    Me.bAccess = False
                     Me.lblRemaining.Text = "Profiles Remaining=" & Me.MachinesRemaining.ToString
                     Me.lblSuccessful.Text = "Profiles Deleted=" & Me.MachinesSuccessful.ToString
                     Exit Sub
@@ -864,6 +868,7 @@ Public Class DltProfile
             Me.bRegValues = True
             Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Registry SID Key Present"
         End If
+        MyValue = ""
         Try
             regKey2 = Xkey.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileGuid\" & GUIDCheck)
             MyValue = regKey2.GetValue("SIDString")
@@ -879,7 +884,8 @@ Public Class DltProfile
             Me.bRegValues = True
             Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Registry GUID Key Present"
         End If
-        If IO.Directory.Exists(CheckPath) Then
+        ' The folder is looked for on the PC's admin share, as Delete_Profiles removed it there.
+        If IO.Directory.Exists("\\" & XPC & "\" & Replace(CheckPath, ":", "$")) Then
             Me.bFileSystem = True
             Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Some Files/Folders Remain" & """"
         Else
