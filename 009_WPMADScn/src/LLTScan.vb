@@ -534,9 +534,11 @@ Public Class LLTScan
             sw1 = New StreamWriter(fs1)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error Rereating User1 File")
-            sw1.Close()
-            fs1.Close()
-            Me.Close()
+            If sw1 IsNot Nothing Then sw1.Close()
+            If fs1 IsNot Nothing Then fs1.Close()
+            FileClose(2)
+            bStopFlag = True
+            Exit Sub
         End Try
 
         Dim sRecord As String
@@ -561,6 +563,7 @@ Public Class LLTScan
             FileClose(2)
             sw1.Close()
             fs1.Close()
+            bStopFlag = True
             Exit Sub
         End Try
 
@@ -581,7 +584,8 @@ Public Class LLTScan
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error Reading Final User LLT Temp File")
             FileClose(4)
-            Me.Close()
+            bStopFlag = True
+            Exit Sub
         End Try
 
         Dim fs2 As FileStream
@@ -592,9 +596,11 @@ Public Class LLTScan
             sw2 = New StreamWriter(fs2)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error Recreating Final User LLT File")
-            sw2.Close()
-            fs2.Close()
-            Me.Close()
+            If sw2 IsNot Nothing Then sw2.Close()
+            If fs2 IsNot Nothing Then fs2.Close()
+            FileClose(4)
+            bStopFlag = True
+            Exit Sub
 
         End Try
 
@@ -617,7 +623,7 @@ Public Class LLTScan
             Do While Not EOF(4)
                 sHold1 = LineInput(4)
                 ' Element 1 is the text after the first "CN=". A line without "CN=" throws here,
-                ' and the catch below closes the form.
+                ' and the catch below ends the run as failed.
                 aCN = Split(sHold1, "CN=")
                 sHoldDN = aCN(1)
                 aComma = Split(sHoldDN, ",")
@@ -649,7 +655,8 @@ Public Class LLTScan
             FileClose(4)
             sw2.Close()
             fs2.Close()
-            Me.Close()
+            bStopFlag = True
+            Exit Sub
         End Try
 
         ' Only the final UserLLT.cfg remains, for Update_Database to read.

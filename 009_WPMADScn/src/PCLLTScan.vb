@@ -100,6 +100,7 @@ Public Class PCLLTScan
                 File.Delete(ComputerScriptFile)
             End If
             Me.Close()
+            Exit Sub
         End If
         ' Switches the wizard to the status page and hides both buttons so that no second scan can
         ' start while this one runs.
@@ -374,19 +375,19 @@ Public Class PCLLTScan
         '----------------------------------------------
         'Step 3: Parse Scan file
         '----------------------------------------------
-        lbl1B.Text = "Processing Complete"
-        PB1A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+        lbl2B.Text = "Processing Complete"
+        PB2A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
         Update()
-        lbl2A.Text = "Evaluating Data"
-        lbl2B.Text = "Parsing"
-        PB2A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\RunOp.png")
+        lbl3A.Text = "Evaluating Data"
+        lbl3B.Text = "Parsing"
+        PB3A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\RunOp.png")
         Update()
         ' Sets bStopFlag when the raw output cannot be moved or opened, which is how a script that
         ' quit early is detected.
         Parse_PCLLT_File()
         If bStopFlag = False Then
-            lbl2B.Text = "Parsing Complete"
-            PB2A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+            lbl3B.Text = "Parsing Complete"
+            PB3A.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
             Update()
             '----------------------------------------------
             'Step 4: Update databse with scan results
