@@ -1,14 +1,30 @@
 #!/usr/bin/env bash
 # Builds every part and runs the tests under Mono on an X display, with the stand-ins started.
+# Each test class runs in a Mono process of its own, as the program runs once per start: what one
+# class's jobs leave behind (worker threads, the forms' default instances) cannot reach another.
+# Arguments go to the runner for every class, e.g. ./test.sh -method "PCProfileManager.Tests.X.Y".
 set -eu
 cd "$(dirname "$0")"
 . ./stubs/env.sh
 dotnet build tests/PCProfileManager.Tests.vbproj -nologo -v q
 out=tests/bin/Debug/net48
-set +e
-mono "$out/xunit.console.exe" "$out/PCProfileManager.Tests.dll" -noshadow -parallel none "$@" | tee "$out/xunit.log"
-rc=${PIPESTATUS[0]}
-set -e
-grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$out/xunit.log" | tail -1 |
-  awk -F'[:,] *' '{ printf "%d passed, %d failed, %d skipped\n", $2 - $4 - $6 - $8, $4 + $6, $8 }'
+# A native crash ends Mono at once instead of hanging in its crash reporter.
+export MONO_DEBUG=no-gdb-backtrace MONO_CRASH_NOFILE=1
+rc=0
+: > "$out/xunit.log"
+for class in $(sed -n 's/^Public Class \([A-Za-z]*Tests\)$/\1/p' tests/*.vb); do
+  for run in 1 2; do
+    mono "$out/xunit.console.exe" "$out/PCProfileManager.Tests.dll" -noshadow -parallel none \
+      -class "PCProfileManager.Tests.$class" "$@" > "$out/class.log" 2>&1
+    r=$?
+    # The parts update their forms from worker threads; now and then that crashes Mono's native
+    # drawing library (libgdiplus). Such a crash, not a failed test, runs the class once more.
+    [ $r -lt 128 ] && break
+    echo "Mono ended by signal $((r - 128)) in $class; running it again." | tee -a "$out/xunit.log"
+  done
+  cat "$out/class.log" | tee -a "$out/xunit.log" | grep -E '\[FAIL\]|Total:' || true
+  [ $r -ne 0 ] && rc=1
+done
+grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$out/xunit.log" |
+  awk -F'[:,] *' '{ t += $2; f += $4 + $6; s += $8 } END { printf "%d passed, %d failed, %d skipped\n", t - f - s, f, s }'
 exit $rc

@@ -20,6 +20,10 @@ Public MustInherit Class ProgramFolder
         ' The pointer stays in a corner no window covers: when it enters a window, Mono's hover
         ' timer is switched on and off from the parts' worker threads at once, and can fail.
         Cursor.Position = New Point(0, Screen.PrimaryScreen.Bounds.Height - 1)
+        ' What the last test left to finalize (Mono's drawing objects among it) is finalized now,
+        ' while no form is drawing.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
