@@ -5,6 +5,9 @@
 # Arguments go to the runner for every class, e.g. ./test.sh -method "PCProfileManager.Tests.X.Y".
 set -eu
 cd "$(dirname "$0")"
+# The directory stand-in starts from its seed on every run.
+stubs/directory/stop.sh
+rm -rf "${PCPM_STATE:-/tmp/pcpm}/slapd"
 . ./stubs/env.sh
 dotnet build tests/PCProfileManager.Tests.vbproj -nologo -v q
 out=tests/bin/Debug/net48
