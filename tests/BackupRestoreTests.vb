@@ -15,7 +15,6 @@ Public MustInherit Class ProfileJobs
     Protected Const Guid As String = "{6F1C0B0E-5E7A-4B1B-9D2A-1B2C3D4E5F60}"
     Protected Const BobPath As String = "C:\DOCUMENTS AND SETTINGS\BOB"
     Protected ReadOnly Repo As String = Path.Combine(Path.GetTempPath(), "B10Repo")
-    Private ReadOnly PCs As New List(Of String)
 
     Protected Sub New()
         If Directory.Exists(Repo) Then Directory.Delete(Repo, True)
@@ -24,19 +23,8 @@ Public MustInherit Class ProfileJobs
 
     Public Overrides Sub Dispose()
         MyBase.Dispose()
-        For Each pc In PCs
-            Run("sh", MakePCScript(), "-d", pc)
-        Next
         Directory.Delete(Repo, True)
     End Sub
-
-    Private Function MakePCScript() As String
-        Dim d = New DirectoryInfo(Dir)
-        While Not File.Exists(Path.Combine(d.FullName, "stubs", "make-pc.sh"))
-            d = d.Parent
-        End While
-        Return Path.Combine(d.FullName, "stubs", "make-pc.sh")
-    End Function
 
     Protected Shared Function Run(program As String, ParamArray args() As String) As String
         Dim info As New ProcessStartInfo(program, String.Join(" ", args.Select(Function(a) "'" & a & "'"))) With {.UseShellExecute = False, .RedirectStandardOutput = True}
@@ -46,12 +34,6 @@ Public MustInherit Class ProfileJobs
             Return out
         End Using
     End Function
-
-    ''' <summary>Makes stand-in PC name with make-pc.sh's options; a profile of BOB uses Sid and Guid.</summary>
-    Protected Sub MakePC(name As String, ParamArray options() As String)
-        PCs.Add(name)
-        Run("sh", {MakePCScript(), name}.Concat(options).ToArray())
-    End Sub
 
     Protected Sub AddProfile(pc As String, userType As String)
         AddRow("PROFILES", Nothing, pc, "", "Local Profile", "BOB", BobPath, "1", userType, "BOB", "Bob", "Valid Profile", Today, Today, Sid, Guid)

@@ -8,25 +8,10 @@ Imports Xunit
 Public Class HostTests
     Inherits ProgramFolder
 
-    Private ReadOnly Made As New List(Of String)
     Private ReadOnly Dated As String = FormatDateTime(Today, DateFormat.ShortDate)
 
     Public Sub New()
         File.Delete(Path.Combine(Dir, "ping.tmp"))
-    End Sub
-
-    Public Overrides Sub Dispose()
-        MyBase.Dispose()
-        For Each pc In Made
-            MakePC("-d", pc)
-        Next
-    End Sub
-
-    Private Sub MakePC(ParamArray args() As String)
-        If args(0) <> "-d" Then Made.Add(args(0))
-        Using p = Process.Start(New ProcessStartInfo(Path.Combine(Dir, "../../../../stubs/make-pc.sh"), String.Join(" ", args.Select(Function(a) "'" & a & "'"))) With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
     End Sub
 
     ''' <summary>

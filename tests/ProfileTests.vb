@@ -9,25 +9,10 @@ Imports Xunit
 Public Class ProfileTests
     Inherits ProgramFolder
 
-    Private ReadOnly Made As New List(Of String)
     Private ReadOnly Dated As String = FormatDateTime(Today, DateFormat.ShortDate)
     Private Const BobGuid = "5B0B0B0B-1111-2222-3333-444455556666"
     Private Const BobSid = "S-1-5-21-1-2-3-1001"
     Private Const Home = "C:\DOCUMENTS AND SETTINGS\"
-
-    Public Overrides Sub Dispose()
-        MyBase.Dispose()
-        For Each pc In Made
-            MakePC("-d", pc)
-        Next
-    End Sub
-
-    Private Sub MakePC(ParamArray args() As String)
-        If args(0) <> "-d" Then Made.Add(args(0))
-        Using p = Process.Start(New ProcessStartInfo(Path.Combine(Dir, "../../../../stubs/make-pc.sh"), String.Join(" ", args.Select(Function(a) "'" & a & "'"))) With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
-    End Sub
 
     ''' <summary>
     ''' The program's main window (the default instance, which the dialogs answer to) on the list

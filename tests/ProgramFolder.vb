@@ -12,6 +12,7 @@ Public MustInherit Class ProgramFolder
     Implements IDisposable
 
     Protected ReadOnly Dir As String = Application.StartupPath
+    Private ReadOnly PCs As New List(Of String)
 
     Protected Sub New()
         For Each name In {"pmdb.mdb", "Load.cfg", "Load.bak", "Users.cfg", "Users.bak", "Grps.cfg", "temp.tmp", "complete.flg", "WPMPLE.wpm"}
@@ -30,6 +31,21 @@ Public MustInherit Class ProgramFolder
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Close()
         Next
+        For Each pc In PCs
+            MakePCScript("-d", pc)
+        Next
+    End Sub
+
+    ''' <summary>Makes stand-in PC name with stubs/make-pc.sh's options; it is removed after the test.</summary>
+    Protected Sub MakePC(name As String, ParamArray options() As String)
+        PCs.Add(name)
+        MakePCScript({name}.Concat(options).ToArray())
+    End Sub
+
+    Private Sub MakePCScript(ParamArray args() As String)
+        Using p = Process.Start(New ProcessStartInfo(Path.Combine(Dir, "../../../../stubs/make-pc.sh"), String.Join(" ", args.Select(Function(a) "'" & a & "'"))) With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
     End Sub
 
     ''' <summary>The rows of a table of pmdb.mdb, read straight from its SQLite file.</summary>
