@@ -16,16 +16,11 @@ export MONO_DEBUG=no-gdb-backtrace MONO_CRASH_NOFILE=1
 rc=0
 : > "$out/xunit.log"
 for class in $(sed -n 's/^Public Class \([A-Za-z]*Tests\)$/\1/p' tests/*.vb); do
-  for run in 1 2; do
-    mono "$out/xunit.console.exe" "$out/PCProfileManager.Tests.dll" -noshadow -parallel none \
-      -class "PCProfileManager.Tests.$class" "$@" > "$out/class.log" 2>&1
-    r=$?
-    # The parts update their forms from worker threads; now and then that crashes Mono's native
-    # drawing library (libgdiplus). Such a crash, not a failed test, runs the class once more.
-    [ $r -lt 128 ] && break
-    echo "Mono ended by signal $((r - 128)) in $class; running it again." | tee -a "$out/xunit.log"
-  done
-  cat "$out/class.log" | tee -a "$out/xunit.log" | grep -E '\[FAIL\]|Total:' || true
+  r=0
+  mono "$out/xunit.console.exe" "$out/PCProfileManager.Tests.dll" -noshadow -parallel none \
+    -class "PCProfileManager.Tests.$class" "$@" > "$out/class.log" 2>&1 || r=$?
+  [ $r -ge 128 ] && echo "Mono ended by signal $((r - 128)) in $class." >> "$out/class.log"
+  cat "$out/class.log" | tee -a "$out/xunit.log" | grep -E '\[FAIL\]|Total:|Mono ended' || true
   [ $r -ne 0 ] && rc=1
 done
 grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$out/xunit.log" |

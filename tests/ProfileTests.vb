@@ -53,8 +53,6 @@ Public Class ProfileTests
             AddRow("MACHINES", pc, Nothing, Nothing, #1/5/2026#, Nothing, Nothing, Nothing, 0, Nothing, 1, Nothing, "Yes-1/5/2026")
         Next
         Dim counters As String = Nothing
-        ' The scan thread sets the form's controls itself: the form's own thread waits for it, as
-        ' Mono's drawing breaks when two threads draw at once.
         Using New Dialogs().On(Of LorreTo.ProScnFrm)(
             Sub(f)
                 If f.cmdClose.Visible Then
@@ -62,7 +60,6 @@ Public Class ProfileTests
                     f.cmdClose.PerformClick()
                 ElseIf f.TabControl1.SelectedTab Is f.TabPage1 Then
                     f.cmdNext.PerformClick()
-                    f.oThread.Join()
                 End If
             End Sub).OnMessage("OK")
             MainWindow({1, 0}, Function(m) m.ListView1, "S8PUBLIC", "S8GONE").ScanComputerProfilesToolStripMenuItem.PerformClick()
@@ -166,14 +163,12 @@ Public Class ProfileTests
         AddProfile("S8PC1", "ERIN", "S-1-5-21-1-2-3-1004", "{E0E0E0E0-1111-2222-3333-444455556666}")
         AddProfile("S8PC2", "BOB", BobSid, "{" & BobGuid & "}")
         Dim shown As String() = Nothing
-        ' The delete thread sets the form's controls itself: the form's own thread waits for it.
         Using New Dialogs().On(Of PC_Profile_Manager.DeleteUserDialog)(
             Sub(f)
                 f.cbDeleteProfiles.Checked = True
                 f.OK_Button.PerformClick()
             End Sub).On(Of WPMprDlt.DltAll)(
             Sub(f)
-                If f.oThread.IsAlive Then f.oThread.Join()
                 If f.cmdClose.Visible Then
                     shown = Statuses(f.ListView1)
                     f.cmdClose.PerformClick()

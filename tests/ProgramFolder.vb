@@ -18,9 +18,6 @@ Public MustInherit Class ProgramFolder
         For Each name In {"pmdb.mdb", "Load.cfg", "Load.bak", "Users.cfg", "Users.bak", "Grps.cfg", "temp.tmp", "complete.flg", "WPMPLE.wpm"}
             File.Delete(Path.Combine(Dir, name))
         Next
-        ' The pointer stays in a corner no window covers: when it enters a window, Mono's hover
-        ' timer is switched on and off from the parts' worker threads at once, and can fail.
-        Cursor.Position = New Point(0, Screen.PrimaryScreen.Bounds.Height - 1)
         ' What the last test left to finalize (Mono's drawing objects among it) is finalized now,
         ' while no form is drawing.
         GC.Collect()

@@ -514,6 +514,8 @@ Partial Public Class ProScnFrm
     ''' resetting per-machine state after each call.
     ''' </summary>
     Private Sub Scan_Machines()
+        ' Started on oThread, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Scan_Machines)) : Return
         '## Profile Erase Section Begins###
         MachineCount = 0
         MachinesRemaining = 0

@@ -54,8 +54,8 @@ Public Class ScanPCInfo
     End Sub
 
     Private Sub Load_Defaults()
-        ' The scan runs on oThread and sets label, button and ListView properties directly. This
-        ' setting stops WinForms from throwing on those cross-thread calls.
+        ' The scan, started on oThread, sets label, button and ListView properties on the form's
+        ' thread (see Start_Info_scan); this setting no longer comes into play.
         Control.CheckForIllegalCrossThreadCalls = False
         ToolStripStatusLabel1.Text = "Welcome to the PC Info Wizard - Page 1"
 
@@ -134,12 +134,14 @@ Public Class ScanPCInfo
 
         Cursor.Current = Cursors.WaitCursor
 
-        ' From here the form stays responsive while Start_Info_scan walks the list on the
-        ' background thread.
+        ' Start_Info_scan, started on the background thread, walks the list on the form's
+        ' thread.
         oThread.Start()
     End Sub
 
     Private Sub Start_Info_scan()
+        ' Started on oThread, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Start_Info_scan)) : Return
         Dim Counter As Integer
         For Counter = 1 To Machines.Count
             Me.sComputer = ""

@@ -7,11 +7,11 @@ Imports System.Environment
 
 ''' <summary>
 ''' Code-behind for the last-logon wizard. Load fixes the file paths and step icons. The Start
-''' button writes a VBScript, and a worker thread runs it through WScript. When the script exits,
-''' the worker thread calls UpdateStatus through oCallBack, which parses the script's output and
-''' writes each user's date into the database. oCallBack.Invoke is an ordinary delegate call, so
-''' UpdateStatus, Parse_UserLLT_File and Update_Database all run on the worker thread rather than
-''' the UI thread.
+''' button writes a VBScript, and a worker thread hands Launch_Scan to the UI thread, which runs it
+''' through WScript. When the script exits, Launch_Scan calls UpdateStatus through oCallBack, which
+''' parses the script's output and writes each user's date into the database. oCallBack.Invoke is
+''' an ordinary delegate call, so UpdateStatus, Parse_UserLLT_File and Update_Database all run on
+''' the UI thread too.
 ''' </summary>
 Public Class LLTScan
 
@@ -86,8 +86,8 @@ Public Class LLTScan
     ''' startup folder and puts all step icons into the idle state.
     ''' </summary>
     Private Sub LLTScan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The worker thread updates labels and images directly after the scan. With this check
-        ' switched off, those cross-thread control accesses don't throw.
+        ' Launch_Scan hands itself from the worker thread to this one, which alone updates labels
+        ' and images; this check no longer comes into play.
         Control.CheckForIllegalCrossThreadCalls = False
 
         bBadOp = False
@@ -446,6 +446,8 @@ Public Class LLTScan
 
     'This routine launches the LLT File Gathering Script.
     Private Sub Launch_Scan()
+        ' Started on oThread, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Launch_Scan)) : Return
         ' The locals shadow the fields of the same names. The command line itself is built from
         ' the field UserScriptFile.
         Dim sArgs As String

@@ -52,8 +52,8 @@ Public Class PCLLTScan
 
     Private Sub PCLLTScan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim objShell As Object
-        ' UpdateStatus and the methods it calls run on the scan thread and set labels and images
-        ' directly, which this setting allows.
+        ' UpdateStatus and the methods it calls set labels and images on the form's thread (see
+        ' Launch_Scan); this setting no longer comes into play.
         CheckForIllegalCrossThreadCalls = False
         bBadOp = False
         bStopFlag = False
@@ -359,15 +359,15 @@ Public Class PCLLTScan
         oCallBack = New UpdateStatusDelegate(AddressOf Me.UpdateStatus)
         'Run the command, and wait for completion
         If bBadOp = False Then
-            ' The handler returns at once and the form stays responsive; the remaining steps
-            ' continue on thr1.
+            ' The handler returns at once; thr1 hands the remaining steps back to the form's
+            ' thread.
             thr1.Start()
         End If
     End Sub
 
     ''' <summary>
-    ''' Runs on the scan thread after WScript has exited, because a delegate's Invoke runs the
-    ''' target on the calling thread. It chains parsing and the database update, and decides from
+    ''' Runs on the form's thread after WScript has exited, as Launch_Scan does, because a
+    ''' delegate's Invoke runs the target on the calling thread. It chains parsing and the database update, and decides from
     ''' bStopFlag which one ends the run.
     ''' </summary>
     Sub UpdateStatus()
@@ -413,6 +413,8 @@ Public Class PCLLTScan
         End If
     End Sub
     Private Sub Launch_Scan()
+        ' Started on thr1, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Launch_Scan)) : Return
         Dim sCommand As String
         Dim sSystemFolder As String
         Dim sScript As String

@@ -111,8 +111,8 @@ Public Class DltAll
         oThread.Start()
     End Sub
     Private Sub Load_Defaults()
-        ' Lets the worker thread set label, button and list properties directly without the
-        ' cross-thread exception.
+        ' Start_Operations hands itself from the worker thread to the form's thread, which alone
+        ' sets label, button and list properties; this setting no longer comes into play.
         Control.CheckForIllegalCrossThreadCalls = False
         sWorkingDirectory = Application.StartupPath
         ' Selection file read by Load_File_Information; deleted by Close, Cancel and FormClosing.
@@ -200,6 +200,8 @@ Public Class DltAll
     ''' a file with three lines runs X = 1, 2, 3.
     ''' </summary>
     Private Sub Start_Operations()
+        ' Started on oThread, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Start_Operations)) : Return
         If bVistaLoaded = False Then
             Load_Defaults()
             Load_Vista_Exclusions()

@@ -184,9 +184,8 @@ Public Class ProfRes
     ''' instance.
     ''' </summary>
     Private Sub Set_Defaults()
-        ' Restore_Operations runs on oThread and writes to ListView1, the labels and the cursor
-        ' directly. This setting stops Windows Forms from raising an exception for those calls
-        ' from another thread.
+        ' Restore_Operations, started on oThread, writes to ListView1, the labels and the cursor
+        ' on the form's thread. This setting no longer comes into play.
         Control.CheckForIllegalCrossThreadCalls = False
         cmdClose.Visible = False
         TODAYSDATE = Date.Today
@@ -304,6 +303,8 @@ Public Class ProfRes
     ''' goes to column 2 of the row added for this entry.
     ''' </summary>
     Private Sub Restore_Operations()
+        ' Started on oThread, the job hands itself to the form's thread, the only one that may change the form.
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf Restore_Operations)) : Return
         If TargetPC.Count > 0 Then
             For i As Integer = 1 To TargetPC.Count
                 bProfileAvailable = False
