@@ -3,7 +3,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Walks the user through a three-step scan: it writes a VBScript file, runs it under WScript.exe
-''' on a worker thread, reshapes the script's output, and copies each computer's last logon into the
+''' on the form's thread, reshapes the script's output, and copies each computer's last logon into the
 ''' MACHINES table of pmdb.mdb. cmdStart_Click writes the script and starts Launch_Scan, which waits
 ''' for the script to exit and then calls UpdateStatus through oCallBack. UpdateStatus calls
 ''' Parse_PCLLT_File and, unless bStopFlag was set, then Update_Database. PC.cfg is reused: the
