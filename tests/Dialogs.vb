@@ -40,7 +40,7 @@ Public Class Dialogs
         Busy = True
         Try
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If Not f.Visible OrElse Not f.Modal AndAlso f.GetType().Name <> "MessageBoxForm" Then Continue For
+                If Not f.Visible OrElse Not f.Modal Then Continue For
                 For Each a In Answers
                     If a.Key.Invoke(f) Then
                         a.Value.Invoke(f)
