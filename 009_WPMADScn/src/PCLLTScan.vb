@@ -367,8 +367,8 @@ Public Class PCLLTScan
 
     ''' <summary>
     ''' Runs on the form's thread after WScript has exited, as Launch_Scan does, because a
-    ''' delegate's Invoke runs the target on the calling thread. It chains parsing and the database update, and decides from
-    ''' bStopFlag which one ends the run.
+    ''' delegate's Invoke runs the target on the calling thread. It chains parsing and the
+    ''' database update, and decides from bStopFlag which one ends the run.
     ''' </summary>
     Sub UpdateStatus()
         Dim intProcessExitCode As Integer
