@@ -138,10 +138,13 @@ Partial Public Class ProScnFrm
         'Still have to cycle through the RecordSert, to get an accurate Record Count
         Try
             ' If the cursor cannot move to the first row, the error text is shown and the method
-            ' returns without loading anything or closing the form.
+            ' returns without loading anything, closing the database connection and the form.
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
+            Me.Close()
             Exit Sub
         End Try
 
@@ -162,6 +165,8 @@ Partial Public Class ProScnFrm
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Exit Sub
         End Try
 
@@ -241,6 +246,8 @@ Partial Public Class ProScnFrm
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Exit Sub
         End Try
 
@@ -258,6 +265,8 @@ Partial Public Class ProScnFrm
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Exit Sub
         End Try
 
