@@ -86,7 +86,11 @@ Partial Public Class ProScnFrm
                             ObjRS.Update()
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error updating Machines Table")
+                            ObjRS.CancelUpdate()
+                            ObjRS.Close()
+                            ObjConn.Close()
                             Me.Close()
+                            Exit Sub
                         End Try
                         ' Only the first row whose field 0 matches is updated; later rows with the
                         ' same name are left alone.
@@ -101,6 +105,7 @@ Partial Public Class ProScnFrm
         Else
             MsgBox("Missing Profile Count File. Contact Technical Support for Assistance", MsgBoxStyle.Critical, "Profile Count Update")
             Me.Close()
+            Exit Sub
         End If
         ToolStripStatusLabel1.Text = "Updating Database Computers that failed to scan..."
         Update()
@@ -142,7 +147,11 @@ Partial Public Class ProScnFrm
                             ObjRS.Update()
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error updating Machines Table")
+                            ObjRS.CancelUpdate()
+                            ObjRS.Close()
+                            ObjConn.Close()
                             Me.Close()
+                            Exit Sub
                         End Try
                         Exit Do
                     Else
@@ -242,10 +251,13 @@ Partial Public Class ProScnFrm
                     Update()
                     DirFolderSize1 = "0.00"
                     FolderSizex = 0
-                    ' Create_Manifest runs only when the folder exists; otherwise ProfileSize and
-                    ' bManifestComplete keep whatever values they already held.
+                    ' Create_Manifest runs only when the folder exists; otherwise ProfileSize is
+                    ' taken as zero and bManifestComplete as true.
                     If System.IO.Directory.Exists(Folder) = True Then
                         Create_Manifest(Folder)
+                    Else
+                        ProfileSize = 0
+                        bManifestComplete = True
                     End If
                     If ProfileSize > 0 Then
                         ' Converts bytes to megabytes: 5,242,880 bytes gives 5.
@@ -322,10 +334,13 @@ Partial Public Class ProScnFrm
                         Update_DB()
                         Update_Profile_Count()
                         If System.IO.File.Exists(TempFile) = True Then
+                            System.IO.File.Delete(TempFile)
                         End If
                         If System.IO.File.Exists(TempFile2) = True Then
+                            System.IO.File.Delete(TempFile2)
                         End If
                         If System.IO.File.Exists(ProfileCountFile) = True Then
+                            System.IO.File.Delete(ProfileCountFile)
                         End If
                         Exit Sub
                     End If

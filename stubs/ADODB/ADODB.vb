@@ -246,6 +246,11 @@ Namespace ADODB
             End If
         End Sub
 
+        Public Sub CancelUpdate()
+            Added = Nothing
+            Changed.Clear()
+        End Sub
+
         Public Sub Delete(Optional AffectRecords As AffectEnum = AffectEnum.adAffectCurrent)
             If Pos >= Rows.Count OrElse CurrentDeleted Then Throw New COMException("Either BOF or EOF is True, or the current record has been deleted. Requested operation requires a current record.")
             Using cmd As New SqliteCommand("DELETE FROM [" & Table & "] WHERE rowid = @id", Conn.Db)
