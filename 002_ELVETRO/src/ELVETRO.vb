@@ -8,5 +8,6 @@ Public Class ELVETRO
         Dim tmUser As New UsrSync
         ' Returns only after the dialog closes.
         tmUser.ShowDialog()
+        tmUser.Dispose()
     End Sub
 End Class
