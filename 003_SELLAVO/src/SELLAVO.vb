@@ -10,6 +10,7 @@ Public Class SELLAVO
         Dim M As New ScanPCInfo
         ' Any return value of ShowDialog is ignored.
         M.ShowDialog()
+        M.Dispose()
     End Sub
 
 
