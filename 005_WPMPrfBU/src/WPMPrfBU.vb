@@ -7,6 +7,7 @@ Public Class WPMPrfBU
     Public Sub Backup_Profile()
         Dim myFrm As New ProfBU
         myFrm.ShowDialog()
+        myFrm.Dispose()
     End Sub
 
 End Class
