@@ -258,14 +258,20 @@ Public Class AddEvalPCWiz
             lblStat1B.Text = "Pending"
             lblStatComplete.Visible = False
             ' Image.FromFile throws if the image file is missing from the startup folder.
-            pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\NoOp.png")
-            pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\NoOp.png")
+            Load_Image(pb1, sWorkingDirectory & "\NoOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\NoOp.png")
             pbComplete.Visible = False
             ToolStripStatusLabel1.Text = "Welcome to the Add PC Wizard-Evaluation Version - Page 1"
         End If
     End Sub
 
 #End Region
+
+    Private Sub Load_Image(ByVal pb As PictureBox, ByVal sFile As String)
+        Dim oldImage As System.Drawing.Image = pb.Image
+        pb.Image = System.Drawing.Image.FromFile(sFile)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
 
 #Region "Close"
 
@@ -296,8 +302,8 @@ Public Class AddEvalPCWiz
         cmdBack.Visible = False
         lblStat1B.Text = "Running"
         lblStatComplete.Visible = False
-        pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\RunOp.png")
-        pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\NoOp.png")
+        Load_Image(pb1, sWorkingDirectory & "\RunOp.png")
+        Load_Image(pbComplete, sWorkingDirectory & "\NoOp.png")
         pbComplete.Visible = False
         gbAddStatus.Visible = True
         ' Update forces a repaint so the Running status shows before the scan, which runs on the
@@ -332,11 +338,11 @@ Public Class AddEvalPCWiz
                 ' an empty first line counts as a failure.
                 If tempload > "" Then
                     lblStat1B.Text = "Successfull"
-                    pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+                    Load_Image(pb1, sWorkingDirectory & "\GoodOp.png")
                     Me.Update()
                     FileClose(1)
                     lblStatComplete.Text = "Operation Completed Successfully. Click Next to Continue"
-                    pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+                    Load_Image(pbComplete, sWorkingDirectory & "\GoodOp.png")
                     pbComplete.Visible = True
                     lblStatComplete.Visible = True
                     ' Start is disabled after a success, so the scan can't be run again on this
@@ -349,12 +355,12 @@ Public Class AddEvalPCWiz
                     cmdClose.Visible = False
                 Else
                     lblStat1B.Text = "Failed"
-                    pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                    Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
                     Me.Update()
                     MsgBox("Scan of Active Directory Failed. Insure you have rights and can access Active Directory.", MsgBoxStyle.Critical, "Scan of Active Directory Failed")
                     FileClose(1)
                     lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                    pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                    Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                     pbComplete.Visible = True
                     lblStatComplete.Visible = True
                     cmdNext.Visible = False
@@ -366,12 +372,12 @@ Public Class AddEvalPCWiz
                 End If
             Catch ex As Exception
                 lblStat1B.Text = "Failed"
-                pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Scan of Active Directory Failed")
                 FileClose(1)
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -381,12 +387,12 @@ Public Class AddEvalPCWiz
             End Try
         Else
             lblStat1B.Text = "Failed"
-            pb1.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
             Me.Update()
             MsgBox("Scan of Active Directory Failed. Insure you have rights and Network Access to retrieve Active Directory Information.", MsgBoxStyle.Critical, "Scan of Active Directory Failed")
             FileClose(1)
             lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-            pbComplete.Image = System.Drawing.Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
             pbComplete.Visible = True
             lblStatComplete.Visible = True
             cmdNext.Visible = False
@@ -825,9 +831,10 @@ Public Class AddEvalPCWiz
                 ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                ObjRS.Close()
-                ObjConn.Close()
+                If ObjRS.State = ObjectStateEnum.adStateOpen Then ObjRS.Close()
+                If ObjConn.State = ObjectStateEnum.adStateOpen Then ObjConn.Close()
                 Close()
+                Exit Sub
             End Try
 
             If File.Exists(GroupFile) Then
@@ -842,17 +849,18 @@ Public Class AddEvalPCWiz
                         ObjRS.Fields(0).Value = UCase(cPC.Item(j))
                         ObjRS.Fields(1).Value = UCase(cPath.Item(j))
                         ObjRS.Fields(2).Value = UCase(cGroup.Item(j)) 'Do a collection that will have a list for move
-                        cAdd.Add(UCase(cGroup.Item(j)))
                         ' Only fields 0, 1, 2, 9 and 10 are assigned: the upper-cased name, path
                         ' and group, the value 1, and the add date text taken from Load.cfg.
                         ObjRS.Fields(9).Value = 1
                         ObjRS.Fields(10).Value = cAddDate.Item(j)
                         Try
-                            ' A failed Update is swallowed, so the row is skipped silently while
-                            ' its group name is already in cAdd.
+                            ' A failed Update is reported and cancelled, and its group name is
+                            ' not put in cAdd.
                             ObjRS.Update()
+                            cAdd.Add(UCase(cGroup.Item(j)))
                         Catch ex As Exception
-
+                            ObjRS.CancelUpdate()
+                            MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Update Error")
                         End Try
 
                         Exit For
@@ -868,9 +876,10 @@ Public Class AddEvalPCWiz
                 ObjRS.Open(tempstr, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                ObjRS.Close()
-                ObjConn.Close()
+                If ObjRS.State = ObjectStateEnum.adStateOpen Then ObjRS.Close()
+                If ObjConn.State = ObjectStateEnum.adStateOpen Then ObjConn.Close()
                 Close()
+                Exit Sub
             End Try
             ' One GROUPS row is attempted per added machine, so a group shared by two machines is
             ' sent twice; duplicates aren't filtered here and any rejected Update is ignored.
