@@ -311,7 +311,7 @@ Public Class Restore
         ' Load leaves ListView1 empty when no backup matches, so the user is told why and the
         ' dialog closes.
         If ListView1.Items.Count = 0 Then
-            MsgBox("The selected machine does not have the same operating system as the available backups. Operation aborted.", MsgBoxStyle.Information Or MsgBoxStyle.ApplicationModal, "No OS Match")
+            If PCName.Count > 0 Then MsgBox("The selected machine does not have the same operating system as the available backups. Operation aborted.", MsgBoxStyle.Information Or MsgBoxStyle.ApplicationModal, "No OS Match")
             cmdCancel.PerformClick()
         End If
     End Sub
