@@ -230,6 +230,9 @@ Partial Public Class frmMain
                     ' dropped.
                     If PingNoToAll = False Then
                         PromptBox.Text = "Get Profile Info on Selected Computers"
+                        If PromptBox.pbWarn.Image IsNot Nothing Then
+                            PromptBox.pbWarn.Image.Dispose()
+                        End If
                         PromptBox.pbWarn.Image = Image.FromFile(sWorkingDirectory & "\ProfileInfo.png")
                         PromptBox.ShowDialog()
                     End If
