@@ -129,7 +129,7 @@ Partial Public Class frmMain
             ObjRS.Open(strRequest4, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Return
         End Try
 
