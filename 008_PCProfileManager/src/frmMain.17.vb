@@ -135,9 +135,9 @@ Partial Public Class frmMain
                         intDate = tspDeltaT.Days
                         If YoungerDays = 0 And OlderDays <> 0 Then
                             ' Lower-bound-only case. With OlderDays = 30, a row 45 days old is
-                            ' listed and a row 29 days old is not. Rows whose date text reads
-                            ' 1/1/1601 are excluded.
-                            If intDate >= OlderDays And sngDate <> "1/1/1601" Then
+                            ' listed and a row 29 days old is not. Rows dated 1/1/1601 are
+                            ' excluded.
+                            If intDate >= OlderDays And dtmDate <> New Date(1601, 1, 1) Then
                                 ListView9.Sorting = SortOrder.None
                                 ListView9.BeginUpdate()
                                 lvUsers = New ListViewItem(ObjRS.Fields(0).Value.ToString)
