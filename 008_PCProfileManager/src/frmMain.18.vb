@@ -217,7 +217,7 @@ Partial Public Class frmMain
                     If ObjRS.Fields(11).Value.ToString > "" Then
                         strTimeStamp = ObjRS.Fields(11).Value
                     Else
-                        strTimeStamp = "12/31/1600"
+                        strTimeStamp = New System.DateTime(1600, 12, 31).ToString
                     End If
                     If strTimeStamp > "" Then
                         ' The text is converted using the current culture; a value that cannot be
