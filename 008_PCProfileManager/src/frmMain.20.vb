@@ -98,9 +98,10 @@ Partial Public Class frmMain
                         ObjRS.Open(strRequest6, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                     Catch Ex As Exception
                         MsgBox(Ex.Message, vbCritical, "Database Connection Error")
-                        ObjConn.Close()
+                        If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
                         Exit Sub
                     End Try
+                    Skip = False
                     ' MoveFirst throws on an empty recordset; Skip then prevents the scan.
                     Try
                         'Try to move to the first row
@@ -143,6 +144,9 @@ Partial Public Class frmMain
                         ObjRS.Close()
                         ' Closing here lets the next selected row set the connection properties
                         ' and open it again.
+                        ObjConn.Close()
+                    Else
+                        ObjRS.Close()
                         ObjConn.Close()
                     End If
                 End If
