@@ -82,7 +82,7 @@ Friend bIsEval As Boolean
             ObjRS.Open(strRequest6, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Catch excpt As Exception
             MsgBox(excpt.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
         Try
@@ -252,7 +252,7 @@ Friend bIsEval As Boolean
             ObjRS.Open(strRequest3, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Catch excpt As Exception
             MsgBox(excpt.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
         Try
@@ -352,7 +352,7 @@ Friend bIsEval As Boolean
             ObjRS.Open(strRequest1, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Catch excpt As Exception
             MsgBox(excpt.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
         Try
