@@ -241,40 +241,42 @@ Partial Public Class frmMain
             'add data to file for deletion
             fs = New FileStream(strListBoxFile, FileMode.Create)
             ds = New StreamWriter(fs)
-
             Try
-                ObjRS.MoveFirst()
-            Catch objException As Exception
+                Try
+                    ObjRS.MoveFirst()
+                Catch objException As Exception
+                End Try
+
+                ' Each profile row is tested against every collected ID. The first match writes one
+                ' line and stops the inner loop, so a row is written at most once.
+                While Not ObjRS.EOF
+                    'Make appropriate entry in file
+                    For intUser = 1 To colUserIDs.Count
+
+                        ' Profile rows store the ID wrapped in braces; for example, ID abc becomes
+                        ' {abc} before it is compared with Fields(14).
+                        sUserFromAD = "{" + colUserIDs(intUser) + "}"
+
+                        If (ObjRS.Fields(14).Value = sUserFromAD) Then
+
+                            intComputers = intComputers + 1
+
+                            ' Writes one line per matching row, with Fields 1, 5, 8, 13 and 14 joined
+                            ' by semicolons; intComputers counts these lines.
+                            ds.WriteLine(ObjRS.Fields(1).Value + ";" + ObjRS.Fields(5).Value + ";" + ObjRS.Fields(8).Value + ";" + ObjRS.Fields(13).Value + ";" + ObjRS.Fields(14).Value)
+                            Exit For
+                        End If
+                    Next
+
+                    ObjRS.MoveNext()
+                End While
+
+                ObjRS.Close()
+                ObjConn.Close()
+            Finally
+                ds.Close()
+                fs.Close()
             End Try
-
-            ' Each profile row is tested against every collected ID. The first match writes one
-            ' line and stops the inner loop, so a row is written at most once.
-            While Not ObjRS.EOF
-                'Make appropriate entry in file
-                For intUser = 1 To colUserIDs.Count
-
-                    ' Profile rows store the ID wrapped in braces; for example, ID abc becomes
-                    ' {abc} before it is compared with Fields(14).
-                    sUserFromAD = "{" + colUserIDs(intUser) + "}"
-
-                    If (ObjRS.Fields(14).Value = sUserFromAD) Then
-
-                        intComputers = intComputers + 1
-
-                        ' Writes one line per matching row, with Fields 1, 5, 8, 13 and 14 joined
-                        ' by semicolons; intComputers counts these lines.
-                        ds.WriteLine(ObjRS.Fields(1).Value + ";" + ObjRS.Fields(5).Value + ";" + ObjRS.Fields(8).Value + ";" + ObjRS.Fields(13).Value + ";" + ObjRS.Fields(14).Value)
-                        Exit For
-                    End If
-                Next
-
-                ObjRS.MoveNext()
-            End While
-
-            ObjRS.Close()
-            ObjConn.Close()
-            ds.Close()
-            fs.Close()
 
             ' If no line was written, the empty file is deleted and Delete_Profile is skipped
             ' later.
@@ -312,6 +314,14 @@ Partial Public Class frmMain
         Catch objException As Exception
             MsgBox("User data is missing from the database or the database is corrupt.", MsgBoxStyle.Critical, "Missing User Data")
             bDataRecordIsEmpty = True
+            Try
+                ObjRS.Close()
+            Catch objCloseException As Exception
+            End Try
+            Try
+                ObjConn.Close()
+            Catch objCloseException As Exception
+            End Try
 
             Exit Sub
         End Try
