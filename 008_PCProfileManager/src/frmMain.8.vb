@@ -209,6 +209,7 @@ Partial Public Class frmMain
                     ' until the user answers.
                     If PingNoToAll = False Then
                         'Show the Warning() Form
+                        If fWarn.pbWarn.Image IsNot Nothing Then fWarn.pbWarn.Image.Dispose()
                         fWarn.Text = "Ping Selected Computers" : fWarn.pbWarn.Image = Image.FromFile(sWorkingDirectory & "\Ping.png") : fWarn.ShowDialog()
                     End If
                     'If the user has indicated that this PC is ok to ping add its index to Sel Collection
@@ -242,6 +243,8 @@ Partial Public Class frmMain
             ' Clearing the status here makes each machine's checks start from an empty value.
             MachinePingStatus = ""
         Next
+        If fWarn.pbWarn.Image IsNot Nothing Then fWarn.pbWarn.Image.Dispose()
+        fWarn.Dispose()
 
         'If the user has decided to abort this operation then close any newly created objects and withdraw from the subroutine
         If MachinePingStatus = "Abort" Then
