@@ -168,6 +168,7 @@ Public Class WMPDBChkDup
             DBRecSet.Open(ADOCmdStr, DBConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         Catch err As Exception
             MsgBox(err.Message, MsgBoxStyle.Critical, "Failed to Open Connection to Database")
+            If DBConn.State = ADODB.ObjectStateEnum.adStateOpen Then DBConn.Close()
             Return
         End Try
 
@@ -235,8 +236,8 @@ Public Class WMPDBChkDup
             Try
                 If File.Exists(BackupLoadFile) = True Then
                     File.Delete(BackupLoadFile)
-                    File.Copy(LoadFile, BackupLoadFile)
                 End If
+                File.Copy(LoadFile, BackupLoadFile)
             Catch err As Exception
                 MsgBox(err.Message, MsgBoxStyle.Critical, "Error Deleting or copying Computer Backup File")
             End Try
@@ -674,10 +675,14 @@ Public Class WMPDBChkDup
         End With
         'Set and open data recordset
         DBConn.Open()
-        ' Errors from opening the connection or recordset are not caught here and reach the
-        ' caller. Nothing has been written at that point apart from the earlier deletions of the
-        ' flag and temp file.
-        DBRecSet.Open(ADOCmdStr, DBConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
+        ' Errors from opening the connection or recordset reach the caller. Nothing has been
+        ' written at that point apart from the earlier deletions of the flag and temp file.
+        Try
+            DBRecSet.Open(ADOCmdStr, DBConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
+        Catch
+            DBConn.Close()
+            Throw
+        End Try
 
         'Load Database values into an array
         Try
