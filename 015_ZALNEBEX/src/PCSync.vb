@@ -371,6 +371,7 @@ Public Class PCSync
                     ADGroup.Add(uMachine(2))
                     ADAdded.Add(uMachine(3))
                 Else
+                    FileClose(1)
                     lblStat2B.Text = "Failed"
                     pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
                     Me.Update()
@@ -447,6 +448,7 @@ Public Class PCSync
             ' steps use on the same table.
             ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         Catch exp As Exception
+            ObjConn.Close()
             MsgBox(exp.Message, MsgBoxStyle.Critical, "Database Connection Error")
             lblStat2B.Text = "Failed to open Database Connection"
             pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
@@ -466,6 +468,8 @@ Public Class PCSync
         Try
             ObjRS.MoveFirst()
         Catch exp As Exception
+            ObjRS.Close()
+            ObjConn.Close()
             MsgBox(exp.Message, MsgBoxStyle.Critical, "Empty Database")
             lblStat2B.Text = "Database Empty"
             pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
@@ -593,7 +597,7 @@ Public Class PCSync
         End If
     End Sub
     ''' <summary>
-    ''' Appends one MACHINES row per name left in ADMachines, then lists those names in ListView1.
+    ''' Appends one MACHINES row per name left in ADMachines, then lists the names saved in ListView1.
     ''' An error on opening the connection or recordset shows a message and returns before any row
     ''' is written.
     ''' </summary>
@@ -625,6 +629,7 @@ Public Class PCSync
             Try
                 ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch exp As Exception
+                ObjConn.Close()
                 MsgBox(exp.Message, MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
@@ -633,6 +638,7 @@ Public Class PCSync
                     'Add New Record
                     ObjRS.AddNew()
                 Catch exp As Exception
+                    Continue For
                 End Try
                 ' Columns are addressed by position, so this relies on the table's column order.
                 ' Columns not set here are left to the table's defaults.
@@ -646,7 +652,9 @@ Public Class PCSync
                 ObjRS.Fields(11).Value = "Unknown"
                 Try
                     ObjRS.Update()
+                    _Add.Add(ADMachines(oX))
                 Catch exp As Exception
+                    ObjRS.CancelUpdate()
                 End Try
             Next
             Try
@@ -660,8 +668,8 @@ Public Class PCSync
                 ListView1.Items.Clear()
                 ListView1.Sorting = SortOrder.Ascending
                 ListView1.BeginUpdate()
-                For oX = 1 To ADMachines.Count
-                    AddItem = New ListViewItem(ADMachines(oX).ToString())
+                For oX = 1 To _Add.Count
+                    AddItem = New ListViewItem(_Add(oX).ToString())
                     ListView1.Items.AddRange(New ListViewItem() {AddItem})
                 Next
                 ListView1.EndUpdate()
@@ -696,12 +704,15 @@ Public Class PCSync
             Try
                 ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch exp As Exception
+                ObjConn.Close()
                 MsgBox(exp.Message, MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
             Try
                 ObjRS.MoveFirst()
             Catch exp As Exception
+                ObjRS.Close()
+                ObjConn.Close()
                 MsgBox(exp.Message, MsgBoxStyle.Critical, "Database Empty")
                 Exit Sub
             End Try
@@ -726,6 +737,7 @@ Public Class PCSync
                 ' the machine name.
                 ObjRS.Open(strRequest2, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch exp As Exception
+                ObjConn.Close()
                 MsgBox(exp.Message, MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
