@@ -183,7 +183,7 @@ SkipRecord:
             ObjRS.Open(strRequest4, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic, -1)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
 
@@ -290,7 +290,7 @@ SkipRecord:
                     ObjRS.Open(strRequest5, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic, -1)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                    ObjConn.Close()
+                    If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
                     Exit Sub
                 End Try
 

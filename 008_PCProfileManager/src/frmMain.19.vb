@@ -608,7 +608,7 @@ Partial Public Class frmMain
       Catch ex As Exception
          MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
          ' Database connection error, close and exit
-         ObjConn.Close()
+         If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
          Exit Sub
       End Try
 

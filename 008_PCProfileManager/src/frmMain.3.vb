@@ -60,7 +60,7 @@ Partial Public Class frmMain
             ObjRS.Open(strRequest3, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
         ' If MoveFirst raises any error, Errored is set and the method closes the connection and
@@ -182,7 +182,7 @@ Partial Public Class frmMain
             ObjRS.Open(strRequest4, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
         Try

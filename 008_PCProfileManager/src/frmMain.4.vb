@@ -75,7 +75,7 @@ Partial Public Class frmMain
         Catch Exp As Exception
 
             MsgBox(Exp.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
 
         End Try
@@ -251,7 +251,7 @@ Partial Public Class frmMain
         Catch Exp As Exception
 
             MsgBox(Exp.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
 
         End Try

@@ -773,7 +773,7 @@ Public Class LLTScan
             cmdStart.Text = "&Close"
             cmdStart.Visible = True
             Me.Update()
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             bBadOp = True
             Exit Sub
         End Try

@@ -676,7 +676,7 @@ SkipToEOF:
             cmdStart.Text = "&Close"
             cmdStart.Visible = True
             Update()
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             bBadOp = True
             Exit Sub
         End Try

@@ -520,7 +520,7 @@ Public Class WPMADScn
             ObjRS.Open(strRequest, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-            ObjConn.Close()
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
             Exit Sub
         End Try
 
