@@ -133,13 +133,19 @@ Public Class AdPCWiz
             lblStatComplete.Visible = False
             ' The icons are loaded from the startup folder on every call, and a missing png raises
             ' an error out of this handler.
-            pb1.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
-            pb2.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
-            pb3.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
-            pbComplete.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
+            Load_Image(pb1, sWorkingDirectory & "\NoOp.png")
+            Load_Image(pb2, sWorkingDirectory & "\NoOp.png")
+            Load_Image(pb3, sWorkingDirectory & "\NoOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\NoOp.png")
             pbComplete.Visible = False
             ToolStripStatusLabel1.Text = "Welcome to the Add PC Wizard-Page 1"
         End If
+    End Sub
+
+    Private Sub Load_Image(ByVal pb As PictureBox, ByVal sFile As String)
+        Dim oldImage As System.Drawing.Image = pb.Image
+        pb.Image = Image.FromFile(sFile)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
     ''' <summary>
     ''' Runs the whole pipeline synchronously: scan, duplicate check, group load, then machine load.
@@ -162,15 +168,15 @@ Public Class AdPCWiz
         ChkDateString = ""
         '==================== Start Scan =============================
         panelAddDB.Visible = False
-        pbAddPC.Image = Image.FromFile(sWorkingDirectory & "\Upload Database.png")
+        Load_Image(pbAddPC, sWorkingDirectory & "\Upload Database.png")
         lblStat1B.Text = "Running"
         lblStat2B.Text = "Pending"
         lblStat3B.Text = "Pending"
         lblStatComplete.Visible = False
-        pb1.Image = Image.FromFile(sWorkingDirectory & "\RunOp.png")
-        pb2.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
-        pb3.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
-        pbComplete.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
+        Load_Image(pb1, sWorkingDirectory & "\RunOp.png")
+        Load_Image(pb2, sWorkingDirectory & "\NoOp.png")
+        Load_Image(pb3, sWorkingDirectory & "\NoOp.png")
+        Load_Image(pbComplete, sWorkingDirectory & "\NoOp.png")
         pbComplete.Visible = False
         gbAddStatus.Visible = True
         ' The work below blocks the message loop, so Update is called after each status change to
@@ -209,12 +215,12 @@ Public Class AdPCWiz
                 ' same failed display.
                 If LoadPCName > "" Then
                     lblStat1B.Text = "Successfull"
-                    pb1.Image = Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+                    Load_Image(pb1, sWorkingDirectory & "\GoodOp.png")
                     Me.Update()
                     FileClose(1)
                 Else
                     lblStat1B.Text = "Failed"
-                    pb1.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                    Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
                     Me.Update()
                     MsgBox("Scan of Active Directory Failed. Insure you have rights and can access Active Directory.", MsgBoxStyle.Critical, "Scan of Active Directory Failed")
                     FileClose(1)
@@ -225,7 +231,7 @@ Public Class AdPCWiz
                     lblStat3A.Visible = False
                     lblStat3B.Visible = False
                     lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                    pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                    Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                     pbComplete.Visible = True
                     lblStatComplete.Visible = True
                     cmdNext.Visible = False
@@ -236,7 +242,7 @@ Public Class AdPCWiz
                 End If
             Catch ex As Exception
                 lblStat1B.Text = "Failed"
-                pb1.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Scan of Active Directory Failed")
                 FileClose(1)
@@ -247,7 +253,7 @@ Public Class AdPCWiz
                 lblStat3A.Visible = False
                 lblStat3B.Visible = False
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -259,7 +265,7 @@ Public Class AdPCWiz
         Else
             ' Having no load file at all after the scan is treated the same way as an empty one.
             lblStat1B.Text = "Failed"
-            pb1.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pb1, sWorkingDirectory & "\BadOp.png")
             Me.Update()
             MsgBox("Scan of Active Directory Failed. Insure you have rights and Network Access to retrieve Active Directory Information.", MsgBoxStyle.Critical, "Scan of Active Directory Failed")
             FileClose(1)
@@ -270,7 +276,7 @@ Public Class AdPCWiz
             lblStat3A.Visible = False
             lblStat3B.Visible = False
             lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-            pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
             pbComplete.Visible = True
             lblStatComplete.Visible = True
             cmdNext.Visible = False
@@ -280,7 +286,7 @@ Public Class AdPCWiz
             Exit Sub
         End If
         lblStat2B.Text = "Scanning Database for Duplicate Computers"
-        pb2.Image = Image.FromFile(sWorkingDirectory & "\RunOp.png")
+        Load_Image(pb2, sWorkingDirectory & "\RunOp.png")
         Me.Update()
         ' The duplicate check reports only through the flag file: its presence after this call is
         ' the sole success signal, and it is deleted again at the end of a run so it cannot
@@ -288,16 +294,16 @@ Public Class AdPCWiz
         CheckDups.Check_For_Duplicates("MACHINES")
         If System.IO.File.Exists(FlagFile) = True Then
             lblStat2B.Text = "Duplicate Scan Complete"
-            pb2.Image = Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+            Load_Image(pb2, sWorkingDirectory & "\GoodOp.png")
             Me.Update()
         Else
             lblStat2B.Text = "Failed Scanning for Duplicates"
-            pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pb2, sWorkingDirectory & "\BadOp.png")
             pb3.Visible = False
             lblStat3A.Visible = False
             lblStat3B.Visible = False
             lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-            pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
             pbComplete.Visible = True
             lblStatComplete.Visible = True
             Me.Update()
@@ -307,7 +313,7 @@ Public Class AdPCWiz
         ' reuses file number 1, which is free here because the first-line read above closed it.
         Call Load_Groups()
         lblStat3B.Text = "Loading Computers into Database"
-        pb3.Image = Image.FromFile(sWorkingDirectory & "\RunOp.png")
+        Load_Image(pb3, sWorkingDirectory & "\RunOp.png")
         Me.Update()
         LoadPCName = ""
         If System.IO.File.Exists(LoadFile) = True Then
@@ -319,10 +325,10 @@ Public Class AdPCWiz
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Error Opening Load File")
                 FileClose(1)
                 lblStat3B.Text = "Failed to open Load File"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -351,11 +357,11 @@ Public Class AdPCWiz
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Error reading Load Data File")
                 lblStat3B.Text = "Failed to open Load File"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 FileClose(1)
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -391,10 +397,10 @@ Public Class AdPCWiz
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
                 lblStat3B.Text = "Failed to open Database Connection"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -410,10 +416,10 @@ Public Class AdPCWiz
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
                 lblStat3B.Text = "Failed to open Database Connection"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -463,13 +469,13 @@ Public Class AdPCWiz
                 panelAddDB.Visible = False
                 lblStat3B.Visible = True
                 lblStat3B.Text = "Database Load Completed Successfully"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\GoodOp.png")
                 Me.Update()
             Else
                 panelAddDB.Visible = False
                 lblStat3B.Text = "No computers to load into the database"
                 lblStatComplete.Text = "Click Close to Continue"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\NoOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\NoOp.png")
                 lblStat3B.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -501,7 +507,7 @@ Public Class AdPCWiz
             End Try
             pbComplete.Visible = True
             lblStatComplete.Visible = True
-            pbComplete.Image = Image.FromFile(sWorkingDirectory & "\GoodOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\GoodOp.png")
             ' Next is re-enabled only here, after a full successful load, which lets the user
             ' reach the final page.
             cmdNext.Enabled = True
@@ -545,10 +551,10 @@ Public Class AdPCWiz
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
                 lblStat3B.Text = "Failed to open Database Connection"
-                pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
                 Me.Update()
                 lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-                pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+                Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
                 pbComplete.Visible = True
                 lblStatComplete.Visible = True
                 cmdNext.Visible = False
@@ -581,10 +587,10 @@ Public Class AdPCWiz
             ' steps.
             MsgBox("Cannot locate the Groups configuration file.", MsgBoxStyle.Critical, "Missing Groups File")
             lblStat3B.Text = "Failed to locate Groups File"
-            pb3.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pb3, sWorkingDirectory & "\BadOp.png")
             Me.Update()
             lblStatComplete.Text = "Operation Failed. Click Close to Continue"
-            pbComplete.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
+            Load_Image(pbComplete, sWorkingDirectory & "\BadOp.png")
             pbComplete.Visible = True
             lblStatComplete.Visible = True
             cmdNext.Visible = False
