@@ -198,6 +198,7 @@ Partial Public Class frmMain
                         'Failed for the Machine, then the last Ping status for that Machine will show "Ping Failed" and hence the users will know
                         'that the Ping For A Particular Machine has Failed because it was Marked to be Scanned.
                         PingPCForm.Text = "Get PC Info on Selected Computers"
+                        If PingPCForm.pbWarn.Image IsNot Nothing Then PingPCForm.pbWarn.Image.Dispose()
                         PingPCForm.pbWarn.Image = Image.FromFile(sWorkingDirectory & "\PCInfo.png")
                         PingPCForm.ShowDialog()
                     End If
