@@ -135,14 +135,14 @@ Partial Public Class frmMain
             'stuff appears so that the user can either say Yes or No for the scan operation for the PC
 
             If MachineCheckForScan = "LV1" Then
-                ' A row is flagged "Date" only when column 1 holds exactly the text "1/1/1601".
-                If ListView1.Items.Item(Location(I)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then MachinePingStatus = "Date"
+                ' A row is flagged "Date" only when column 1 shows the date 1/1/1601.
+                If ListView1.Items.Item(Location(I)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then MachinePingStatus = "Date"
             End If
             If MachineCheckForScan = "LV2" Then
-                If ListView2.Items.Item(Location(I)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then MachinePingStatus = "Date"
+                If ListView2.Items.Item(Location(I)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then MachinePingStatus = "Date"
             End If
             If MachineCheckForScan = "LV8" Then
-                If ListView8.Items.Item(Location(I)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then MachinePingStatus = "Date"
+                If ListView8.Items.Item(Location(I)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then MachinePingStatus = "Date"
             End If
             'If a PC is marked as Manual, then we go and check if the user wants to scan this PC.
             If MachineCheckForScan = "LV1" Then

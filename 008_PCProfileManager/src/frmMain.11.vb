@@ -133,22 +133,22 @@ Partial Public Class frmMain
             MachineToScan = AllMachineCol(MachinesSelected)
 
             If ListView_List = "LV1" Then
-                ' A row whose sub-item 1 reads exactly "1/1/1601" is marked "Date". Every check in
+                ' A row whose sub-item 1 shows the date 1/1/1601 is marked "Date". Every check in
                 ' this loop is skipped once PingYesToAll is True, so after Yes to All the status
                 ' stays "".
-                If ListView1.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                If ListView1.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     MachinePingStatus = "Date"
                 End If
             End If
 
             If ListView_List = "LV2" Then
-                If ListView2.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                If ListView2.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     MachinePingStatus = "Date"
                 End If
             End If
 
             If ListView_List = "LV8" Then
-                If ListView8.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                If ListView8.Items(LVPositionCol(MachinesSelected)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     MachinePingStatus = "Date"
                 End If
             End If

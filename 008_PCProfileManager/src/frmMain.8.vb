@@ -135,22 +135,22 @@ Partial Public Class frmMain
 
             'Check to see if date in  Date of Last OSScan is blank
             If sListViewNo = "LV1" Then
-                ' This is an exact text match on the second column. If PingYesToAll is already
-                ' True, all three checks are skipped, the status stays empty, and the machine is
-                ' accepted without a prompt.
-                If ListView1.Items(oIndexCol.Item(i)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                ' The second column's text is matched with 1/1/1601 as the list writes that date.
+                ' If PingYesToAll is already True, all three checks are skipped, the status stays
+                ' empty, and the machine is accepted without a prompt.
+                If ListView1.Items(oIndexCol.Item(i)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     'If text in this field = 1/1/1601 then set the MachinePingStatus variable to Date and show the Warning() Form
                     MachinePingStatus = "Date"
                 End If
             End If
             If sListViewNo = "LV2" Then
-                If ListView2.Items(oIndexCol.Item(i)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                If ListView2.Items(oIndexCol.Item(i)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     'If text in this field = 1/1/1601 then set the MachinePingStatus variable to Date and show the Warning() Form
                     MachinePingStatus = "Date"
                 End If
             End If
             If sListViewNo = "LV8" Then
-                If ListView8.Items(oIndexCol.Item(i)).SubItems(1).Text = "1/1/1601" And PingYesToAll = False Then
+                If ListView8.Items(oIndexCol.Item(i)).SubItems(1).Text = CStr(New Date(1601, 1, 1)) And PingYesToAll = False Then
                     'If text in this field = 1/1/1601 then set the MachinePingStatus variable to Date and show the Warning() Form
                     MachinePingStatus = "Date"
                 End If
