@@ -334,6 +334,7 @@ Public Class UsrSync
                     ADGuid.Add(strSearchArray(3))
                     ADAdded.Add(TODAYSDATE.ToShortDateString())
                 Else
+                    FileClose(1)
                     lblStat2B.Text = "Failed"
                     pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
                     Me.Update()
