@@ -408,6 +408,7 @@ Public Class UsrSync
         Try
             ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         Catch ex As Exception
+            ObjConn.Close()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Database Connection Error")
             lblStat2B.Text = "Failed to open Database Connection"
             pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
@@ -428,6 +429,8 @@ Public Class UsrSync
         Try
             ObjRS.MoveFirst()
         Catch ex As Exception
+            ObjRS.Close()
+            ObjConn.Close()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Empty Database")
             lblStat2B.Text = "Database Empty"
             pb2.Image = Image.FromFile(sWorkingDirectory & "\BadOp.png")
@@ -573,13 +576,14 @@ Public Class UsrSync
 
     End Sub
     ''' <summary>
-    ''' Inserts one USERS row for each remaining AD user, then lists those names in ListView1.
+    ''' Inserts one USERS row for each remaining AD user, then lists the names saved in ListView1.
     ''' </summary>
     Private Sub Update_Database_Add()
         Dim ADRecAddCount As Integer
         Dim ADControl1 As Integer
         Dim lItem As ListViewItem
         Dim ADUserRid As New Collection
+        Dim _Add As New Collection
         Dim bAddRec As Boolean
 
         bAddRec = False
@@ -605,6 +609,7 @@ Public Class UsrSync
                 ' AddNew needs.
                 ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch ex As Exception
+                ObjConn.Close()
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
@@ -612,6 +617,7 @@ Public Class UsrSync
                 Try
                     ObjRS.AddNew()
                 Catch ex As Exception
+                    Continue For
                 End Try
                 ' Columns are set by position: 0 name, 1 full name, 2 GUID, 4 path and 5 date
                 ' added. Column 3 is not set.
@@ -622,7 +628,9 @@ Public Class UsrSync
                 ObjRS.Fields.Item(5).Value = ADAdded.Item(ADControl1)
                 Try
                     ObjRS.Update()
+                    _Add.Add(ADUsers.Item(ADControl1))
                 Catch ex As Exception
+                    ObjRS.CancelUpdate()
                 End Try
             Next
             Try
@@ -636,8 +644,8 @@ Public Class UsrSync
                 ' as it is inserted.
                 ListView1.Sorting = System.Windows.Forms.SortOrder.Ascending
                 ListView1.BeginUpdate()
-                For ADControl1 = 1 To ADUsers.Count
-                    lItem = New ListViewItem(ADUsers.Item(ADControl1).ToString)
+                For ADControl1 = 1 To _Add.Count
+                    lItem = New ListViewItem(_Add.Item(ADControl1).ToString)
                     ListView1.Items.AddRange(New System.Windows.Forms.ListViewItem() {lItem})
                 Next
                 ListView1.EndUpdate()
@@ -677,6 +685,7 @@ Public Class UsrSync
             Try
                 ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch ex As Exception
+                ObjConn.Close()
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
@@ -684,6 +693,8 @@ Public Class UsrSync
             Try
                 ObjRS.MoveFirst()
             Catch ex As Exception
+                ObjRS.Close()
+                ObjConn.Close()
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Database Empty")
                 Exit Sub
             End Try
@@ -708,6 +719,7 @@ Public Class UsrSync
             Try
                 ObjRS.Open(strRequest2, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Catch ex As Exception
+                ObjConn.Close()
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Database Record Open Failed")
                 Exit Sub
             End Try
