@@ -228,11 +228,13 @@ Partial Public Class ProScnFrm
             ' write to the table.
             ObjRS.Open(strRequest2, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             Try
-                ' MoveFirst throws when the query returns no rows; the method then returns with
-                ' the recordset and connection still open and the wizard still on page 3.
+                ' MoveFirst throws when the query returns no rows; the method then closes the
+                ' recordset and connection and returns with the wizard still on page 3.
                 ObjRS.MoveFirst()
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                ObjRS.Close()
+                ObjConn.Close()
                 Return
             End Try
             If PresentUser.Count > 0 Then
@@ -288,10 +290,12 @@ Partial Public Class ProScnFrm
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Return
         End Try
-        ' As on the add path, an empty table makes MoveFirst throw and the method return with the
-        ' connection still open.
+        ' As on the add path, an empty table makes MoveFirst throw and the method close the
+        ' connection and return.
         While ObjRS.EOF = False
             If REMOVEUSER.Count > 0 Then
                 For x As Integer = 1 To REMOVEUSER.Count
@@ -445,6 +449,8 @@ Partial Public Class ProScnFrm
             bNoUserData = True
             ToolStripStatusLabel1.Text = "PC Profile Scan - Page 2"
             Me.Update()
+            ObjRS.Close()
+            ObjConn.Close()
             Return
         End Try
         While ObjRS.EOF = False

@@ -148,12 +148,14 @@ Public Class DltAll
         ObjConn.Open()
         ' Cursor type 2 and lock type 2 are the ADO dynamic cursor and pessimistic lock values.
         ObjRS.Open(strRequest1, ObjConn, 2, 2)
-        ' If MoveFirst raises, the error text is shown and the method returns with the connection
-        ' still open and bVistaLoaded still False.
+        ' If MoveFirst raises, the error text is shown and the method closes the connection and
+        ' returns with bVistaLoaded still False.
         Try
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Exit Sub
         End Try
         ' First pass only counts records; the cursor is then rewound so the second pass can read
@@ -166,6 +168,8 @@ Public Class DltAll
             ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ObjRS.Close()
+            ObjConn.Close()
             Exit Sub
         End Try
         If NumRecs > 0 Then
@@ -791,6 +795,8 @@ Public Class DltAll
                 ObjRS.MoveFirst()
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                ObjRS.Close()
+                ObjConn.Close()
                 Exit Sub
             End Try
             ' Counts records so the update loop runs only on a non-empty table.

@@ -174,6 +174,8 @@ Public Class DltProfile
             Me.ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Me.ObjRS.Close()
+            Me.ObjConn.Close()
             Exit Sub
         End Try
         ' The recordset is walked once just to count its rows, then rewound, because the row count
@@ -186,6 +188,8 @@ Public Class DltProfile
             Me.ObjRS.MoveFirst()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Me.ObjRS.Close()
+            Me.ObjConn.Close()
             Exit Sub
         End Try
         If rs_count > 0 Then
@@ -914,6 +918,8 @@ Public Class DltProfile
                 Me.ObjRS.MoveFirst()
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                Me.ObjRS.Close()
+                Me.ObjConn.Close()
                 Exit Sub
             End Try
             Do While Me.ObjRS.EOF = False
