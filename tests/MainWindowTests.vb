@@ -99,6 +99,14 @@ Public Class MainWindowTests
         Assert.Equal({"PCNEVER"}, Choose(f, "Searches/Computers/Never Logged On", f.ListView8))
         Assert.Equal({"usernever"}, Choose(f, "Searches/Users/Never Logged On", f.ListView9))
         Assert.Equal({"PCINVALID"}, Choose(f, "Searches/Profiles/Invalid Profiles", f.ListView10))
+        ' Where dates are written day first, a user who never logged on is still no age-range result.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Equal({"user120"}, Choose(f, "Searches/Users/Last Logon > 91 Days", f.ListView9))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
