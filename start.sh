@@ -3,5 +3,5 @@
 set -eu
 cd "$(dirname "$0")"
 . ./stubs/env.sh
-dotnet build 008_PCProfileManager/src/PCProfileManager.vbproj -nologo -v q
-exec mono 008_PCProfileManager/src/bin/Debug/net48/PCProfileManager.exe "$@"
+dotnet build PCProfileManager/PCProfileManager.vbproj -nologo -v q
+exec mono PCProfileManager/bin/Debug/net48/PCProfileManager.exe "$@"
