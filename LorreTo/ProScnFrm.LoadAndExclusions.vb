@@ -133,7 +133,7 @@ Partial Public Class ProScnFrm
         ObjConn.Open()
 
         'Open RecordSet
-        ObjRS.Open(strRequest1, ObjConn, 2, 2)
+        ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
 
         'Still have to cycle through the RecordSert, to get an accurate Record Count
         Try
@@ -239,7 +239,7 @@ Partial Public Class ProScnFrm
         ObjConn.Open()
 
         'Open RecordSet
-        ObjRS.Open(strRequest2, ObjConn, 2, 2)
+        ObjRS.Open(strRequest2, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
 
         'Still have to cycle through the RecordSert, to get an accurate Record Count
         Try

@@ -94,7 +94,7 @@ Partial Public Class frmMain
         ObjConn.Open()
 
         'Open the RecordSet object
-        ObjRS.Open(strRequest1, ObjConn, 2, 2)
+        ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         ' After ObjRS is opened with strRequest1, MoveFirst fails on an empty result, which is
         ' reported as an empty computer table. Execution still continues, and the counting loop
         ' below then finds no rows.

@@ -156,9 +156,9 @@ Partial Public Class frmMain
         End Try
 
         Try
-            ' The cursor and lock arguments 2, 2 (dynamic, pessimistic) give an updatable
-            ' recordset, which ObjRS.Delete and Update further down depend on.
-            ObjRS.Open(strRequest3, ObjConn, 2, 2)
+            ' The dynamic cursor and pessimistic lock give an updatable recordset, which
+            ' ObjRS.Delete and Update further down depend on.
+            ObjRS.Open(strRequest3, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         Catch objException As Exception
         End Try
 
@@ -215,7 +215,7 @@ Partial Public Class frmMain
             End Try
 
             Try
-                ObjRS.Open(strRequest4, ObjConn, 2, 2)
+                ObjRS.Open(strRequest4, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
             Catch objException As Exception
             End Try
 
@@ -302,7 +302,7 @@ Partial Public Class frmMain
         End Try
 
         Try
-            ObjRS.Open(strRequest3, ObjConn, 2, 2)
+            ObjRS.Open(strRequest3, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         Catch objException As Exception
         End Try
 

@@ -146,8 +146,7 @@ Public Class DltAll
             .ConnectionString = DataSource
         End With
         ObjConn.Open()
-        ' Cursor type 2 and lock type 2 are the ADO dynamic cursor and pessimistic lock values.
-        ObjRS.Open(strRequest1, ObjConn, 2, 2)
+        ObjRS.Open(strRequest1, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         ' If MoveFirst raises, the error text is shown and the method closes the connection and
         ' returns with bVistaLoaded still False.
         Try
@@ -790,7 +789,7 @@ Public Class DltAll
                 .ConnectionString = DataSource
             End With
             ObjConn.Open()
-            ObjRS.Open(strRequest5, ObjConn, 2, 2)
+            ObjRS.Open(strRequest5, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
             Try
                 ObjRS.MoveFirst()
             Catch ex As Exception
@@ -819,7 +818,7 @@ Public Class DltAll
             End If
             ObjRS.Close()
             ReadRegistry = 0
-            ObjRS.Open(strRequest3, ObjConn, 2, 2)
+            ObjRS.Open(strRequest3, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
             Try
                 ObjRS.MoveFirst()
             Catch ex As Exception
@@ -858,7 +857,7 @@ Public Class DltAll
                 .ConnectionString = DataSource
             End With
             ObjConn.Open()
-            ObjRS.Open(strRequest3, ObjConn, 2, 2)
+            ObjRS.Open(strRequest3, ObjConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
             Try
                 ObjRS.MoveFirst()
             Catch ex As Exception
