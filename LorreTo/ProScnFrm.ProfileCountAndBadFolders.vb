@@ -286,7 +286,7 @@ Partial Public Class ProScnFrm
                         Update()
                         ' The failure line has three comma fields: machine, "No-" plus the short
                         ' scan date, and the short scan date.
-                        SW3.WriteLine(PC & "," & "No" & "-" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString & "," & FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                        SW3.WriteLine(PC & "," & "No" & "-" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate) & "," & FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                         ' Closing every writer flushes its buffered lines to disk before Update_DB
                         ' and Update_Profile_Count run.
                         SW1.Close()
@@ -322,7 +322,7 @@ Partial Public Class ProScnFrm
                         MachinesRemaining = MachinesRemaining - 1
                         lblRemaining.Text = "Machines Remaining" & "=" & MachinesRemaining.ToString
                         Update()
-                        SW3.WriteLine(PC & "," & "No" & "-" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString & "," & FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                        SW3.WriteLine(PC & "," & "No" & "-" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate) & "," & FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                         SW1.Close()
                         FS1.Close()
                         SW2.Close()
@@ -363,7 +363,7 @@ Partial Public Class ProScnFrm
                     SW1.WriteLine(PC & ";" & "Unknown" & ";" & "Unknown" & ";" & _
                                   NewFolderRootName & ";" & LocalFolderPath & ";" & DirFolderSize1 & ";" & _
                                   "Unknown" & ";" & "Unknown" & ";" & "Unknown" & ";" & FileSize & ";" & _
-                                  LastModified.ToString & ";" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString & ";" & _
+                                  LastModified.ToString & ";" & FormatDateTime(TODAYSDATE, DateFormat.ShortDate) & ";" & _
                                   "Unknown" & ";" & "Unknown")
                     X = ListView1.Items.Count
                     ListView1.Items(X - 1).SubItems(2).Text = "Completed-Invalid Profile"

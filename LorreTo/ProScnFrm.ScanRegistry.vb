@@ -144,7 +144,7 @@ Partial Public Class ProScnFrm
                 Try
                     ' The failure row format is machine, "No-" plus the short date, then the short
                     ' date again; a write error here is swallowed so the cleanup still runs.
-                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                 Catch ex4 As Exception
 
                 End Try
@@ -189,7 +189,7 @@ Partial Public Class ProScnFrm
                 cnt = .Items.Count()
                 ListView1.Items(cnt - 1).SubItems.Item(1).Text = ""
                 Me.Update()
-                SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                 cnt = .Items.Count()
                 ListView1.Items(cnt - 1).SubItems.Item(2).Text = "Failed to connect"
                 MachinesRemaining = MachinesRemaining - 1
@@ -249,7 +249,7 @@ Partial Public Class ProScnFrm
                     cnt = .Items.Count()
                     ListView1.Items(cnt - 1).SubItems.Item(1).Text = ""
                     Me.Update()
-                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                     cnt = .Items.Count()
                     ListView1.Items(cnt - 1).SubItems.Item(2).Text = "Failed to connect"
                     MachinesRemaining = MachinesRemaining - 1
@@ -367,7 +367,7 @@ Partial Public Class ProScnFrm
             lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
             lblSuccessful.Text = "Machines Successful=" & MachinesSuccessful.ToString
             TotalProfileCount = TotalProfileCount + reg.Count
-            SW2.WriteLine(foldername + "," + TotalProfileCount.ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+            SW2.WriteLine(foldername + "," + TotalProfileCount.ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
             SW1.Close()
             FS1.Close()
             SW2.Close()
@@ -458,7 +458,7 @@ Partial Public Class ProScnFrm
                     cnt = .Items.Count()
                     ListView1.Items(cnt - 1).SubItems.Item(1).Text = ""
                     Me.Update()
-                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                     cnt = .Items.Count()
                     ListView1.Items(cnt - 1).SubItems.Item(2).Text = "Access Denied to File System"
                     MachinesRemaining = MachinesRemaining - 1
@@ -585,7 +585,7 @@ Partial Public Class ProScnFrm
                 ' Field order: machine; central path or "No"; profile type; folder name; image
                 ' path; size in MB; user kind; short name; domain full name; note; NTUser.dat last
                 ' write time; scan date; subkey name; GUID.
-                SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + ";" + reg(x) + ";" + reg4(x))
+                SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + ";" + reg(x) + ";" + reg4(x))
                 If x = 1 Then
                     With ListView1
                         cnt = .Items.Count
@@ -668,7 +668,7 @@ Partial Public Class ProScnFrm
                     tstr5 = thousandbase.ToString("####.##")
                     lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
                     Me.Update()
-                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + ";" + reg(x) + ";" + reg4(x))
+                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + ";" + reg(x) + ";" + reg4(x))
                     If x = 1 Then
                         With ListView1
                             cnt = .Items.Count
@@ -698,7 +698,7 @@ Partial Public Class ProScnFrm
                     MachinesRemaining = MachinesRemaining - 1
                     lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
                     Me.Update()
-                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+                    SW3.WriteLine(foldername + ",No-" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
                     SW1.Close()
                     FS1.Close()
                     SW2.Close()
@@ -720,7 +720,7 @@ Partial Public Class ProScnFrm
                     Catch ex As Exception
 
                     End Try
-                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + ";" + reg(x) + ";" + reg4(x))
+                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + ";" + reg(x) + ";" + reg4(x))
                     If x = 1 Then
                         With ListView1
                             cnt = .Items.Count
@@ -742,7 +742,7 @@ Partial Public Class ProScnFrm
 
                     ' The folder was sized, but NTUser.dat is missing, so the row carries the
                     ' measured size with the invalid note.
-                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString + ";" + reg(x) + ";" + reg4(x))
+                    SW1.WriteLine(foldername + ";" + (Profile_type(x)) + ";" + tmparray(x) + ";" + reg2(x) + ";" + allusers(x) + ";" + tstr5 + ";" + reg5(x) + ";" + reg3(x) + ";" + UserDomain(x) + ";" + tstr4 + ";" + FileCreationDateTime.ToString + ";" + FormatDateTime(TODAYSDATE, DateFormat.ShortDate) + ";" + reg(x) + ";" + reg4(x))
                     If x = 1 Then
                         With ListView1
                             cnt = .Items.Count
@@ -778,7 +778,7 @@ Partial Public Class ProScnFrm
 
         ' Counts profiles after exclusions; for example, 5 subkeys with 2 excluded add 3.
         TotalProfileCount = TotalProfileCount + reg.Count
-        SW2.WriteLine(foldername + "," + TotalProfileCount.ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString)
+        SW2.WriteLine(foldername + "," + TotalProfileCount.ToString + "," + FormatDateTime(TODAYSDATE, DateFormat.ShortDate))
         SW1.Close()
         FS1.Close()
         SW2.Close()

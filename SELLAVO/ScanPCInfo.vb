@@ -164,7 +164,7 @@ Public Class ScanPCInfo
         Me.sComputer = PC2Scan
         ' Reformatted for every machine because the previous machine's Update_DB call may already
         ' have added a "Yes-" or "No-" prefix.
-        sDate = FormatDateTime(TODAYSDATE, DateFormat.ShortDate).ToString
+        sDate = FormatDateTime(TODAYSDATE, DateFormat.ShortDate)
         MachinesRemaining = MachinesRemaining - 1
         lblRemaining.Text = "Machines Remaining=" & MachinesRemaining.ToString
         ListView1.Items.Add(PC2Scan)

@@ -885,7 +885,7 @@ Public Class DltAll
                         ObjRS.Fields(9).Value = "Unknown"
                         ObjRS.Fields(10).Value = "Invalid Profile-Reg Keys Missing"
                         ObjRS.Fields(11).Value = "1/1/1601"
-                        ObjRS.Fields(12).Value = FormatDateTime((TODAYSDATE), DateFormat.ShortDate).ToString()
+                        ObjRS.Fields(12).Value = FormatDateTime(TODAYSDATE, DateFormat.ShortDate)
                         ObjRS.Fields(13).Value = "Unknown"
                         ObjRS.Fields(14).Value = "Unknown"
                         ObjRS.Update()

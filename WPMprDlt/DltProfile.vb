@@ -1019,7 +1019,7 @@ Public Class DltProfile
                         Me.ObjRS.Fields(9).Value = "Unknown"
                         Me.ObjRS.Fields(10).Value = "Invalid Profile-Reg Keys Missing"
                         Me.ObjRS.Fields(11).Value = "1/1/1601"
-                        Me.ObjRS.Fields(12).Value = FormatDateTime(Me.TODAYSDATE, DateFormat.ShortDate).ToString
+                        Me.ObjRS.Fields(12).Value = FormatDateTime(Me.TODAYSDATE, DateFormat.ShortDate)
                         Me.ObjRS.Fields(13).Value = "Unknown"
                         Me.ObjRS.Fields(14).Value = "Unknown"
                         Me.ObjRS.Update()
