@@ -49,7 +49,7 @@ Partial Public Class frmMain
         ' read rows from that same ListView.
         Dim sListViewNo As String = ""
         Dim i As Integer = 0
-        Dim p3 As New WPMPng.WPMPng
+        Dim objPng As New WPMPng.WPMPng
         ' One warning form is created and reused for every flagged machine in the run.
         Dim fWarn As New WarnForm
         'Initialize PingYes and PingNo Boolean to false
@@ -285,7 +285,7 @@ Partial Public Class frmMain
 
         ' This runs only after a non-empty list has been written and closed. The menu's refresh
         ' handler then reloads the ListViews so the results are visible.
-        p3.main()
+        objPng.main()
 
         'Reload the ListViews
         mnuRefresh.PerformClick()

@@ -7,10 +7,10 @@ Public Class SELLAVO
 
     Sub Scan_PC_Info()
         ' A new instance is created on every call.
-        Dim M As New ScanPCInfo
+        Dim myFrm As New ScanPCInfo
         ' Any return value of ShowDialog is ignored.
-        M.ShowDialog()
-        M.Dispose()
+        myFrm.ShowDialog()
+        myFrm.Dispose()
     End Sub
 
 

@@ -2,10 +2,10 @@ Imports System.windows.Forms
 Imports ADODB
 Public Class ZALNEBEX
 Public Sub PC_Sync()
-    Dim Fname As New PCSync
+    Dim myFrm As New PCSync
     ' ShowDialog blocks the caller until the user closes the window.
-    Fname.ShowDialog()
-    Fname.Dispose()
+    myFrm.ShowDialog()
+    myFrm.Dispose()
 End Sub
 
 End Class
