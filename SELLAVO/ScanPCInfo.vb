@@ -357,8 +357,14 @@ Public Class ScanPCInfo
             .ConnectionString = DataSource
         End With
 
-        ObjConn.Open()
-        ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
+        Try
+            ObjConn.Open()
+            ObjRS.Open(strRequest1, ObjConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
+            If ObjConn.State <> ObjectStateEnum.adStateClosed Then ObjConn.Close()
+            Exit Sub
+        End Try
         Try
             ObjRS.MoveFirst()
         Catch ex As Exception

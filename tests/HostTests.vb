@@ -109,6 +109,24 @@ Public Class HostTests
                       "H6PC2 Unknown Gold Release SN-H6PC2 Yes-" & Dated,
                       "H6GONE    No-" & Dated},
                      Rows("MACHINES").Select(Function(r) String.Join(" ", r(0), r(4), r(5), r(6), r(11))))
+        ' A database that another program holds locked while the scan writes is reported, and the
+        ' scan ends with Close.
+        Dim lock As Mono.Data.Sqlite.SqliteConnection = Nothing
+        Using shown = New Dialogs().On(Of SELLAVO.ScanPCInfo)(
+            Sub(f)
+                If f.cmdClose.Visible Then
+                    lock.Dispose()
+                    f.cmdClose.PerformClick()
+                ElseIf f.cmdNext.Visible Then
+                    lock = New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(Dir, "pmdb.mdb"))
+                    lock.Open()
+                    Call New Mono.Data.Sqlite.SqliteCommand("BEGIN EXCLUSIVE", lock).ExecuteNonQuery()
+                    f.cmdNext.PerformClick()
+                End If
+            End Sub).OnMessage("OK")
+            MainWindow("H6PC1").PCInfo.PerformClick()
+            Assert.Equal(1, shown.Messages.Where(Function(m) m.StartsWith("Database Connection Error: ")).Count())
+        End Using
     End Sub
 
     <Fact>
