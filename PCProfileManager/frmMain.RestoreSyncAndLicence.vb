@@ -161,7 +161,7 @@ Partial Public Class frmMain
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                ObjConn.Close()
+                If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
                 Exit Sub
             Finally
 
@@ -264,7 +264,7 @@ Partial Public Class frmMain
 
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                    ObjConn.Close()
+                    If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
                     Exit Sub
                 Finally
 
@@ -441,7 +441,7 @@ Partial Public Class frmMain
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                ObjConn.Close()
+                If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
                 Exit Sub
             Finally
 
@@ -515,7 +515,7 @@ Partial Public Class frmMain
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Database Connection Error")
-                ObjConn.Close()
+                If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
                 Exit Sub
             Finally
                 'Don't do anything.
