@@ -326,6 +326,8 @@ SkipRecord:
                         ObjRS.Update()
                     Else
                         MsgBox("Invalid Backup Data Results File. Database not updated.", MsgBoxStyle.Critical, "Invalid Database Backup Data File")
+                        ObjRS.Close()
+                        ObjConn.Close()
                         Exit Sub
                     End If
                 Next
@@ -335,6 +337,13 @@ SkipRecord:
                 For j = 1 To CollBackUpFolder.Count
                     strRecLine = CollBackUpFolder.Item(j)
                     allWords = Split(strRecLine, ";")
+                    ' A line that does not split into 9 fields stops the merge, as in the branch above.
+                    If allWords.Length <> 9 Then
+                        MsgBox("Invalid Backup Data Results File. Database not updated.", MsgBoxStyle.Critical, "Invalid Database Backup Data File")
+                        ObjRS.Close()
+                        ObjConn.Close()
+                        Exit Sub
+                    End If
                     Dim UComputerName As String = allWords(0)
                     Dim UProfileName As String = allWords(1)
                     Dim UUserName As String = allWords(2)

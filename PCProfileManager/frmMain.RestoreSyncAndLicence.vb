@@ -308,6 +308,8 @@ Partial Public Class frmMain
                         ObjRS.Update()
                     Else
                         MsgBox("Invalid Restore Data Results File. Database not updated.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Invalid Database Restore Data File")
+                        ObjRS.Close()
+                        ObjConn.Close()
                         Exit Sub
                     End If
                 Next
@@ -321,6 +323,13 @@ Partial Public Class frmMain
                     ' of rows.
                     sStr = ResultsCol2.Item(X)
                     arSElements = Split(sStr, ";")
+                    ' A line that does not split into 9 fields stops the merge, as in the branch above.
+                    If arSElements.Length <> 9 Then
+                        MsgBox("Invalid Restore Data Results File. Database not updated.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Invalid Database Restore Data File")
+                        ObjRS.Close()
+                        ObjConn.Close()
+                        Exit Sub
+                    End If
                     sStrF0 = arSElements(0)
                     sStrF1 = arSElements(1)
                     sStrF2 = arSElements(2)
