@@ -223,8 +223,9 @@ Public Class DltAll
             bOpenFile = False
             bLostConnection = False
             Delete_Profiles(MACHINE(X), PATH(X), USERNAME(X), SID(X), GUID(X))
-            ' bAccess is False only when the registry connection failed, the user was logged on or
-            ' the manifest failed, so those profiles skip verification and database changes.
+            ' bAccess is False only when the registry connection failed, the user was logged on, the
+            ' profile path had no drive or the manifest failed, so those profiles skip verification
+            ' and database changes.
             If bAccess = True Then
                 ListView1.Items(ItemCount - 1).SubItems(2).Text = "Verifying Deletion"
                 Rescan_Profile(MACHINE(X), SID(X), PATH(X), GUID(X))
@@ -402,6 +403,7 @@ Public Class DltAll
                 MachinesRemaining = MachinesRemaining - 1
                 MsgBox("Invalid Profile Path", MsgBoxStyle.Critical, "Bad Profile Path")
                 ListView1.Items(ItemCount - 1).SubItems(2).Text = "Aborted-Invalid Profile Path"
+                bAccess = False
                 Me.Update()
                 Exit Sub
             End If

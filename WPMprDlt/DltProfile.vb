@@ -82,8 +82,8 @@ Public Class DltProfile
     Friend ProfileCount As Integer
     ''' <summary>
     ''' Delete_Profiles clears it when the registry cannot be reached, the user is logged on, the
-    ''' connection attempt fails or the manifest fails. Launch_Process runs Rescan_Profile only
-    ''' while it is still True.
+    ''' connection attempt fails, the profile path has no drive or the manifest fails.
+    ''' Launch_Process runs Rescan_Profile only while it is still True.
     ''' </summary>
     Friend bAccess As Boolean
     Friend bVistaLoaded As Boolean
@@ -472,6 +472,7 @@ Public Class DltProfile
                 Me.MachinesRemaining = Me.MachinesRemaining - 1
                 MsgBox("Invalid Profile Path", MsgBoxStyle.Critical, "Bad Profile Path")
                 Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Aborted-Invalid Profile Path"
+                Me.bAccess = False
                 Me.Update()
                 Exit Sub
             End If

@@ -132,6 +132,8 @@ Public Class ProfileTests
         AddProfile("S8PC1", "BOB", BobSid, "{" & BobGuid & "}")
         AddProfile("S8PC1", "CAROL", CarolSid, CarolGuid)
         AddProfile("S8GONE", "DAVE", "S-1-5-21-1-2-3-1003", "{D0D0D0D0-1111-2222-3333-444455556666}")
+        ' A path with no drive is refused, and its row and the PC's count stay.
+        AddRow("PROFILES", Nothing, "S8PC1", "No", "Local Profile", "FRAN", "\\S8SRV\PROFILES\FRAN", "0.00", "Domain User", "FRAN", "Unknown", "", #1/5/2026#, #1/5/2026#, "Unknown", "Unknown")
         Dim shown As String() = Nothing
         Using New Dialogs().On(Of WPMprDlt.DltProfile)(
             Sub(f)
@@ -139,15 +141,16 @@ Public Class ProfileTests
                     shown = Statuses(f.ListView1)
                     f.cmdClose.PerformClick()
                 ElseIf f.cmdStartScan.Visible Then
-                    f.cmdStartScan.PerformClick()
+                    ' The job runs after this answer returns, so the message it shows is answered too.
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.cmdStartScan.PerformClick))
                 End If
             End Sub).OnMessage("OK")
-            MainWindow({3, 0}, Function(m) m.ListView3, "S8PC1 BOB", "S8PC1 CAROL", "S8GONE DAVE").mnuDeleteProfile.PerformClick()
+            MainWindow({3, 0}, Function(m) m.ListView3, "S8PC1 BOB", "S8PC1 CAROL", "S8GONE DAVE", "S8PC1 FRAN").mnuDeleteProfile.PerformClick()
         End Using
-        Assert.Equal({"S8PC1 BOB Profile Successfully Deleted", "S8PC1 CAROL User logged on-Aborted", "S8GONE DAVE Failed to connect"}, shown)
+        Assert.Equal({"S8PC1 BOB Profile Successfully Deleted", "S8PC1 CAROL User logged on-Aborted", "S8GONE DAVE Failed to connect", "S8PC1 FRAN Aborted-Invalid Profile Path"}, shown)
         Assert.Equal({False, False, False}, OnPC("S8PC1", "BOB", BobSid, "{" & BobGuid & "}"))
         Assert.Equal({True, True, True}, OnPC("S8PC1", "CAROL", CarolSid, CarolGuid))
-        Assert.Equal({"CAROL", "DAVE"}, Rows("PROFILES").Select(Function(r) r(4).ToString()))
+        Assert.Equal({"CAROL", "DAVE", "FRAN"}, Rows("PROFILES").Select(Function(r) r(4).ToString()))
         Assert.Equal({"S8PC1 1 " & Dated & " Yes-" & Dated}, Machines())
         Assert.False(File.Exists(Path.Combine(Dir, "DelProf.tmp")))
     End Sub
