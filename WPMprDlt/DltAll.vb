@@ -63,8 +63,9 @@ Public Class DltAll
            ProfileCount As Integer, ItemCount As Integer
     ''' <summary>
     ''' bAccess is set by Delete_Profiles and decides whether Rescan_Profile runs. bOpenFile is
-    ''' reset per profile and set by Create_Manifest when a file stays locked; it selects the
-    ''' database branch in Rescan_Profile. bLostConnection and bManifestComplete come from
+    ''' reset per profile and set by Create_Manifest when a file stays locked, or by
+    ''' Delete_Profiles when the folder outlives rmdir; it selects the database branch in
+    ''' Rescan_Profile. bLostConnection and bManifestComplete come from
     ''' Create_Manifest, and bRegValues comes from Rescan_Profile.
     ''' </summary>
     Friend bAccess As Boolean, bVistaLoaded As Boolean, bVista As Boolean, bFileSystem As Boolean, _
@@ -432,9 +433,11 @@ Public Class DltAll
                 If bManifestComplete = True And bLostConnection = False Then
                     ListView1.Items(ItemCount - 1).SubItems(2).Text = "Deleting Folders"
                     Me.Update()
-                    ' With Wait set to True, Shell blocks until cmd.exe exits and returns its exit
-                    ' code; 0 is treated as the folders being gone.
+                    ' With Wait set to True, Shell blocks until cmd.exe exits and then returns 0,
+                    ' not rmdir's exit code, so a profile folder still there afterwards marks the
+                    ' profile as not fully removed (bOpenFile).
                     Deleted = Shell(CMD, AppWinStyle.Hide, True)
+                    If Directory.Exists(ProfilePath) Then bOpenFile = True
                     If Deleted = 0 Then
                         ListView1.Items(ItemCount - 1).SubItems(2).Text = "Rescanning Machine"
                         Me.Update()

@@ -98,8 +98,9 @@ Public Class DltProfile
     Friend bManifestComplete As Boolean
     ''' <summary>
     ''' Launch_Process resets it before each profile. Create_Manifest sets it when a delete fails
-    ''' with "cannot access the file" and the file still exists. Rescan_Profile uses it to choose
-    ''' between removing the database row and rewriting it.
+    ''' with "cannot access the file" and the file still exists, Delete_Profiles when the profile
+    ''' folder outlives its removal. Rescan_Profile uses it to choose between removing the
+    ''' database row and rewriting it.
     ''' </summary>
     Friend bOpenFile As Boolean
     Friend oThread As New Threading.Thread(AddressOf Launch_Process)
@@ -503,13 +504,16 @@ Public Class DltProfile
                     Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Deleting Folders"
                     Me.Update()
                     Call Remove_Profile_Folder(XPath)
+                    ' Remove_Profile_Folder drops its errors, so a profile folder still there
+                    ' afterwards marks the profile as not fully removed (bOpenFile).
+                    If IO.Directory.Exists(XPath) Then Me.bOpenFile = True
                     RetVal = 0
 
                     If RetVal = 0 Then
                         Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Rescanning Machine"
                         Me.Update()
-                        ' bOpenFile now reflects the delete pass in Create_Manifest. The folder
-                        ' removal that just ran does not change it.
+                        ' bOpenFile now reflects the delete pass in Create_Manifest and the folder
+                        ' removal that just ran.
                         If Me.bOpenFile = False Then
                             Me.ListView1.Items(Me.ItemCount - 1).SubItems(2).Text = "Profile Deleted Successfully"
                             Me.Update()
