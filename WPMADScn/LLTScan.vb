@@ -27,9 +27,7 @@ Public Class LLTScan
     ''' </summary>
     Private UserScriptFile As String
     ''' <summary>
-    ''' The script writes this file as ".\UserLLT.cfg", relative to its own current directory, but
-    ''' this form reads it from the startup folder. The two paths name the same file only when the
-    ''' process runs with the startup folder as its current directory.
+    ''' The script writes this file by its full path in the startup folder, where this form reads it.
     ''' </summary>
     Private UserLLTFile As String
     ''' <summary>
@@ -348,9 +346,9 @@ Public Class LLTScan
         SwFile.WriteLine("On Error Resume Next")
         SwFile.WriteLine("")
         ' Mode 2 opens the file for writing, and the create flag makes the file if it doesn't
-        ' exist. The relative path resolves against WScript's current directory.
+        ' exist. The full path keeps it in the startup folder, whatever WScript's current directory.
         SwFile.WriteLine("Set working_file = fso_obj.OpenTextFile (""" & _
-                                                            ".\UserLLT.cfg" & """, 2, ""True"")")
+                                                            UserLLTFile & """, 2, ""True"")")
         SwFile.WriteLine("")
         SwFile.WriteLine("If Err.Number <> 0 Then")
         SwFile.WriteLine("     Err.Clear")

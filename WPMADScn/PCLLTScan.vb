@@ -300,10 +300,9 @@ Public Class PCLLTScan
         SWriter.WriteLine("")
         SWriter.WriteLine("On Error Resume Next")
         SWriter.WriteLine("")
-        ' Mode 2 opens the file for writing and overwrites it. The relative path resolves against
-        ' the script host's current directory, so it reaches ComputerOutPutFile only when that
-        ' directory is the startup folder.
-        SWriter.WriteLine("Set working_file = fso_obj.OpenTextFile ("".\PC.cfg"", 2, ""True"")")
+        ' Mode 2 opens the file for writing and overwrites it. The full path keeps it at
+        ' ComputerOutPutFile, whatever the script host's current directory.
+        SWriter.WriteLine("Set working_file = fso_obj.OpenTextFile (""" & ComputerOutPutFile & """, 2, ""True"")")
         SWriter.WriteLine("")
         SWriter.WriteLine("If Err.Number <> 0 Then")
         SWriter.WriteLine("     Err.Clear")

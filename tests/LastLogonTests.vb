@@ -9,6 +9,11 @@ Imports Xunit
 Public Class LastLogonTests
     Inherits ProgramFolder
 
+    ''' <summary>The program runs from another folder than its own, as ./start.sh starts it.</summary>
+    Public Sub New()
+        Environment.CurrentDirectory = Path.GetTempPath()
+    End Sub
+
     ''' <summary>Starts the modeless scan form the menu opened and waits until it has closed.</summary>
     Private Shared Sub Scan(Of T As Form)(start As Action(Of T))
         start(Application.OpenForms.OfType(Of T).Single())
