@@ -251,9 +251,10 @@ Public Class ProfRes
             lblRemaining.Visible = True
             lblSuccessful.Visible = True
             ' Repaints the progress tab before the worker starts, so the counters show before the
-            ' first remote call.
+            ' first remote call. A refused or missing data file leaves no target, and the form
+            ' closes without a worker.
             Me.Update()
-            oThread.Start()
+            If TargetPC.Count > 0 Then oThread.Start()
         End If
     End Sub
 
@@ -285,7 +286,10 @@ Public Class ProfRes
                     TargetPC.Add(sArr(6))
                 Else
                     MsgBox("Invalid Data File. Contact Technical Support.", MsgBoxStyle.Critical, "Restore Data File")
+                    ' Nothing from this file is restored.
+                    TargetPC.Clear()
                     Me.Close()
+                    Exit Do
                 End If
             Loop
             FileClose(1)

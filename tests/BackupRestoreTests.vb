@@ -201,6 +201,19 @@ Public Class RestoreTests
             Assert.Equal({If(target = "B10PC3", "Backed up OS does not match OS on Target Machine", "Restore Failed-Contact with B10GONE lost")}, run.Item1)
             Assert.True(run.Item2)
         Next
+        ' A data file whose line does not split into seven fields is refused, and nothing is restored.
+        File.WriteAllText(Path.Combine(Dir, "ProfRS.tmp"), String.Join(";", "BOB", Repo & ";2", BobPath, "Windows XP", Sid, Guid, "B10PC3") & vbCrLf &
+                          String.Join(";", "BOB", Repo, BobPath, "Windows XP", Sid, Guid, "B10PC3") & vbCrLf)
+        Using shown = New Dialogs().On(Of WPMPrfRs.ProfRes)(
+            Sub(f) If f.cmdStartScan.Visible Then f.BeginInvoke(New MethodInvoker(AddressOf f.cmdStartScan.PerformClick))).OnMessage("OK")
+            Call New WPMPrfRs.WPMPrfRs().Profile_Restore()
+            Dim clock = Stopwatch.StartNew()
+            While clock.Elapsed.TotalSeconds < 3
+                Application.DoEvents()
+            End While
+            Assert.Equal({"Restore Data File"}, shown.Messages.Select(Function(m) m.Split(":"c)(0)))
+        End Using
+        Assert.False(File.Exists(Path.Combine(Dir, "DBM", "RSData.mrg")))
     End Sub
 
 End Class
