@@ -11,11 +11,11 @@ Public Class WMPDBChkDup
 
     ''' <summary>
     ''' Table2Check selects both the SQL table and the queue file that is processed: "MACHINES" uses
-    ''' Load.cfg, "USERS" uses Users.cfg, and "GROUPS" only moves Grps.cfg aside. The steps run in a
-    ''' fixed order: clear the old flag and temp file, read the table, back up and read the queue
-    ''' file, move it to temp.tmp, compare, rewrite it, show the result dialog, delete temp.tmp,
-    ''' write complete.flg. Every failure shows a message box and returns early without writing the
-    ''' flag, so a missing flag means the check did not finish.
+    ''' Load.cfg, "USERS" uses Users.cfg, and "GROUPS" only moves Grps.cfg aside and back. The steps
+    ''' run in a fixed order: clear the old flag and temp file, read the table, back up and read the
+    ''' queue file, move it to temp.tmp, compare, rewrite it, show the result dialog, delete
+    ''' temp.tmp, write complete.flg. Every failure shows a message box and returns early without
+    ''' writing the flag, so a missing flag means the check did not finish.
     ''' </summary>
     Public Sub Check_For_Duplicates(ByVal Table2Check)
 
@@ -549,6 +549,8 @@ Public Class WMPDBChkDup
                 OutputFilePathLoadStream.Close()
 
             Case "GROUPS"
+                ' Groups are not compared: Grps.cfg goes back as it was, so the group list is kept.
+                If File.Exists(OutputFilePathTemp) = True Then File.Move(OutputFilePathTemp, GroupsFile)
         End Select
 
     End Sub
