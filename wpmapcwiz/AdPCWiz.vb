@@ -312,6 +312,9 @@ Public Class AdPCWiz
         ' Groups are loaded before machines. Load_Groups opens and closes ObjConn itself and
         ' reuses file number 1, which is free here because the first-line read above closed it.
         Call Load_Groups()
+        ' A failed group load has shown its failure and the Close button; the computers are then
+        ' not loaded.
+        If cmdClose.Visible Then Exit Sub
         lblStat3B.Text = "Loading Computers into Database"
         Load_Image(pb3, sWorkingDirectory & "\RunOp.png")
         Me.Update()
