@@ -210,6 +210,7 @@ Public Class RestoreTests
             Dim clock = Stopwatch.StartNew()
             While clock.Elapsed.TotalSeconds < 3
                 Application.DoEvents()
+                Threading.Thread.Sleep(20)
             End While
             Assert.Equal({"Restore Data File"}, shown.Messages.Select(Function(m) m.Split(":"c)(0)))
         End Using
