@@ -960,8 +960,8 @@ Public Class ProfRes
     ''' Moves the profile's registry entries to the target. It clears the temporary HKCU branches,
     ''' renames and imports the two extracted registry files locally, and copies the resulting GUID
     ''' and SID keys to the target's HKLM with reg copy. It then clears the temporary branches again
-    ''' and confirms on the target that the GUID key now maps to the SID. bRegExport reports the
-    ''' outcome.
+    ''' and confirms on the target that the GUID key now maps to the SID and the SID key is there.
+    ''' bRegExport reports the outcome.
     ''' </summary>
     Private Sub Build_Registry()
         '- Create temporary registry branches and add registry file and delete temp 
@@ -1095,8 +1095,8 @@ Public Class ProfRes
         Catch ex2
         End Try
         ' The stage succeeds only if the target's ProfileGuid key for this GUID now holds exactly
-        ' the restored SID.
-        If Value = SIDRESTORED Then
+        ' the restored SID and its ProfileList key for this SID was copied.
+        If Value = SIDRESTORED AndAlso localkey2.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileList\" & SIDRESTORED) IsNot Nothing Then
             bRegExport = True
         Else
             bRegExport = False

@@ -189,6 +189,16 @@ Public Class RestoreTests
         End Using
         Assert.Empty(Rows("RESTORE"))
         Assert.False(File.Exists(log))
+
+        ' A target whose ProfileList key takes no copy fails in the registry stage.
+        MakePC("B10PC3")
+        Dim list = "/B10PC3/REGISTRY/HKEY_LOCAL_MACHINE/SOFTWARE/Microsoft/Windows NT/CurrentVersion/ProfileList"
+        Directory.Delete(list)
+        File.WriteAllText(list, "")
+        AddRow("MACHINES", "B10PC3", Nothing, Nothing, Nothing, "Microsoft Windows XP Professional")
+        SelectNode(main, "All Computers")
+        main.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "B10PC3").Selected = True
+        Assert.Equal({"Restore Failed-Contact with B10PC3 lost"}, RestoreTo(Sub() main.mnuRestore.PerformClick()).Item1)
     End Sub
 
     <Fact>
