@@ -1468,12 +1468,13 @@ Public Class ProfRes
         ' /T applies the grant to every subfolder and file.
         SetString = """" & BASEPROFILEPATH & """" & " /G " & Batch_Argument(PROFILENAMERESTORED & ":F") & " administrators:F system:F /T"
         ' echo y answers the confirmation prompt from cacls, so the batch file runs without
-        ' waiting for input.
-        swc.WriteLine("echo y| " & SecurityFile & " " & SetString)
+        ' waiting for input. Shell gives no exit code, so the batch file deletes itself only when
+        ' cacls succeeds: a batch file left behind is the failure.
+        swc.WriteLine("echo y| " & SecurityFile & " " & SetString & " && del " & """" & SecurityRunFile & """")
         swc.Close()
         fsc.Close()
         Value = Shell(CommandFile & " /c " & """" & SecurityRunFile & """", vbHide, True)
-        If Value = 0 Then
+        If Value = 0 And System.IO.File.Exists(SecurityRunFile) = False Then
             bSecuritySet = True
             ListView1.Items(j - 1).SubItems.Item(2).Text = "Profile Security Set"
             Me.Update()
