@@ -314,14 +314,8 @@ Partial Public Class frmMain
         Catch objException As Exception
             MsgBox("User data is missing from the database or the database is corrupt.", MsgBoxStyle.Critical, "Missing User Data")
             bDataRecordIsEmpty = True
-            Try
-                ObjRS.Close()
-            Catch objCloseException As Exception
-            End Try
-            Try
-                ObjConn.Close()
-            Catch objCloseException As Exception
-            End Try
+            If ObjRS.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjRS.Close()
+            If ObjConn.State <> ADODB.ObjectStateEnum.adStateClosed Then ObjConn.Close()
 
             Exit Sub
         End Try
